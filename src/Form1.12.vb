@@ -640,4 +640,272 @@ Partial Public Class Form1
             Label2.Enabled = True
         End If
     End Sub
+
+    '-----------------------------------------
+    ''' <summary>
+    ''' Opens the series file named in SFileName_box: the XML form that SaveState writes, or the
+    ''' text form that starts with "[RLC Series Data" and holds the same names as Key=value lines. A
+    ''' name that does not exist yet starts a new, empty series that is saved there later.
+    ''' </summary>
+    Friend Sub OpenSeriesFile()
+        Clear_Series()
+        Se.FileName = SFileName_box.Text
+        Se.LogName.Add("")
+        Se.LogNameQual.Add("")
+        Se.LogPointRule = New List(Of String)
+        Se.LogPointRule.Add("")
+        If File.Exists(Se.FileName) Then
+            Dim Lines() As String = File.ReadAllLines(Se.FileName)
+            If Lines.Length > 0 AndAlso Lines(0).StartsWith("<?xml") Then
+                Using XR As Xml.XmlReader = Xml.XmlReader.Create(Se.FileName)
+                    Do While XR.Read()
+                        ' An element's value attribute is read under the element's name.
+                        Dim Key As String = XR.Name
+                        Do While XR.MoveToNextAttribute()
+                            SetSeriesField(If(XR.Name = "value", Key, XR.Name), XR.Value)
+                        Loop
+                    Loop
+                End Using
+            Else
+                For Each L As String In Lines
+                    Dim KV() As String = L.Split("=".ToCharArray, 2)
+                    If KV.Length = 2 Then SetSeriesField(KV(0), KV(1))
+                Next
+            End If
+        End If
+        SeriesTitle_box.Text = Se.Title
+        Path_box.Text = Se.OutFolder
+        HTML_box.Text = Se.OutFileName
+        Form6.RetireWork.Checked = Se.PointforRetire
+        For Each C As Control In New Control() {Label32, Label33, Label34, SeriesTitle_box, Path_box, HTML_box, Browse_folder, GroupBox3, Button3, FolderAdd}
+            C.Enabled = True
+        Next
+        TotalRound.Text = Se.Round
+        PreRound.Text = ""
+        PreRound.Text = Math.Min(1, Se.Round)
+        SaveSFile.ForeColor = SystemColors.ControlText
+    End Sub
+
+    ''' <summary>
+    ''' One field of a series file. Event starts the next round; its qual and rule follow it.
+    ''' </summary>
+    Private Sub SetSeriesField(ByVal Key As String, ByVal Value As String)
+        Select Case Key
+            Case "Title" : Se.Title = Value
+            Case "OutputFolder" : Se.OutFolder = Value
+            Case "FileNameHead" : Se.OutFileName = Value
+            Case "PointRule"
+                Dim PR() As String = Value.Split(","c)
+                For i As Integer = 0 To 17
+                    Se.Point(i) = Val(PR(i))
+                Next
+            Case "retire" : Se.PointforRetire = Value
+            Case "Event"
+                Se.LogName.Add(Value)
+                Se.LogNameQual.Add("")
+                Se.LogPointRule.Add("")
+                Se.Round += 1
+            Case "qual" : Se.LogNameQual(Se.Round) = Value
+            Case "rule" : Se.LogPointRule(Se.Round) = Value
+        End Select
+    End Sub
+
+    ''' <summary>
+    ''' Writes the series into SFileName_box's file in the XML form that OpenSeriesFile reads.
+    ''' </summary>
+    Friend Sub SaveState()
+        Dim XWset As New Xml.XmlWriterSettings
+        XWset.Indent = True
+        XWset.IndentChars = "  "
+        Using XW As Xml.XmlWriter = Xml.XmlWriter.Create(SFileName_box.Text, XWset)
+            XW.WriteStartElement("RLC_series")
+            XW.WriteAttributeString("version", "1.0")
+            XW.WriteStartElement("Title")
+            XW.WriteAttributeString("value", Se.Title)
+            XW.WriteEndElement()
+            XW.WriteStartElement("OutputFolder")
+            XW.WriteAttributeString("value", Se.OutFolder)
+            XW.WriteEndElement()
+            XW.WriteStartElement("FileNameHead")
+            XW.WriteAttributeString("value", Se.OutFileName)
+            XW.WriteEndElement()
+            XW.WriteStartElement("PointRule")
+            XW.WriteAttributeString("value", String.Join(",", Se.Point))
+            XW.WriteAttributeString("retire", Se.PointforRetire)
+            XW.WriteEndElement()
+            For i As Integer = 1 To Se.Round
+                XW.WriteStartElement("Event")
+                XW.WriteAttributeString("value", Se.LogName(i))
+                XW.WriteAttributeString("qual", Se.LogNameQual(i))
+                XW.WriteAttributeString("rule", Se.LogPointRule(i))
+                XW.WriteEndElement()
+            Next
+            XW.WriteEndElement()
+        End Using
+        SaveSFile.ForeColor = SystemColors.ControlText
+    End Sub
+
+    Private Sub SaveSFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SaveSFile.Click
+        SaveState()
+    End Sub
+
+    Private Sub BrowseSFile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BrowseSFile.Click
+        If OpenSeriesDialog.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            SFileName_box.Text = OpenSeriesDialog.FileName
+            OpenSeriesFile()
+        End If
+    End Sub
+
+    Private Sub Browse_folder_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Browse_folder.Click
+        If OutFolder.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            ' OutFolder is joined directly to file names, so it ends with the separator.
+            Path_box.Text = OutFolder.SelectedPath
+            If Path_box.Text.EndsWith(PS) = False Then Path_box.Text += PS
+            Se.OutFolder = Path_box.Text
+            SaveSFile.ForeColor = Color.Red
+        End If
+    End Sub
+
+    Private Sub SFileName_box_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SFileName_box.TextChanged
+        SaveSFile.Enabled = SFileName_box.Text <> ""
+    End Sub
+
+    Private Sub SeriesTitle_box_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SeriesTitle_box.TextChanged
+        Se.Title = SeriesTitle_box.Text
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    Private Sub HTML_box_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HTML_box.TextChanged
+        Se.OutFileName = HTML_box.Text
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    Private Sub TotalRound_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TotalRound.TextChanged
+        Dim Some As Boolean = Val(TotalRound.Text) > 0
+        For Each C As Control In New Control() {Series_out, EventSort, RemoveDouble, GroupBox4}
+            C.Enabled = Some
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Shows round n: its logs, and the track, date, winner, laps and entries that ReadLog finds.
+    ''' </summary>
+    Private Sub PreRound_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreRound.TextChanged
+        Dim n As Integer = Val(PreRound.Text)
+        PrevB.Enabled = n > 1
+        NextB.Enabled = n < Se.Round
+        For Each C As Control In New Control() {PreLogFile, PreQualFile, PreTrack, PreDate, PreWinner, PreLap, PreEntry}
+            C.Text = ""
+        Next
+        If n < 1 Or n > Se.Round Then Exit Sub
+        PreLogFile.Text = Se.LogName(n)
+        PreQualFile.Text = Se.LogNameQual(n)
+        EventRule_check.Checked = Se.LogPointRule(n) <> ""
+        If File.Exists(Se.LogName(n)) Then
+            LogFileNameBox.Text = Se.LogName(n)
+            ReadLog(False, False, True, False)
+            If Eve.Entry > 0 Then
+                If Se.LogNameQual(n) <> "" Then AddRead_Qual(Se.LogNameQual(n))
+                PreTrack.Text = Eve.CourseFullName
+                PreDate.Text = Format(Eve.StartDate, "yyyy.MM/dd HH:mm")
+                PreWinner.Text = Eve.Pl(Eve.PosFinish(1)).Name
+                PreLap.Text = Eve.Lap
+                PreEntry.Text = Eve.Entry
+            End If
+            ' The series has taken over Eve, so the race tab is cleared as Series_out does.
+            RaceTab_clear()
+        End If
+    End Sub
+
+    Private Sub PrevB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PrevB.Click
+        PreRound.Text = Val(PreRound.Text) - 1
+    End Sub
+
+    Private Sub NextB_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NextB.Click
+        PreRound.Text = Val(PreRound.Text) + 1
+    End Sub
+
+    Private Sub PreLogFile_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreLogFile.TextChanged
+        Dim Shown As Boolean = PreLogFile.Text <> ""
+        PreRemove.Enabled = Shown
+        AddSQLog.Enabled = Shown
+        EventRule_check.Enabled = Shown
+        If Shown Then
+            PreLogFile.BackColor = Color.FromKnownColor(KnownColor.Window)
+        Else
+            PreLogFile.BackColor = Color.FromKnownColor(KnownColor.Control)
+        End If
+    End Sub
+
+    Private Sub PreQualFile_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreQualFile.TextChanged
+        RemoveSQLog.Enabled = PreQualFile.Text <> ""
+        If PreQualFile.Text = "" Then
+            PreQualFile.BackColor = Color.FromKnownColor(KnownColor.Control)
+        Else
+            PreQualFile.BackColor = Color.FromKnownColor(KnownColor.Window)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Adds a log as the next round, with the qualifying log that ReadLog found. A log in which
+    ''' ReadLog finds fewer than 2 entries is refused, as in Form8.
+    ''' </summary>
+    Private Sub AddRace_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddRace.Click
+        If AddEventDialog.ShowDialog() <> Windows.Forms.DialogResult.OK Then Exit Sub
+        LogFileNameBox.Text = AddEventDialog.FileName
+        ReadLog(False, False, True, True)
+        If Eve.Entry < 2 Then
+            MessageBox.Show("このログはイベントとして登録できません" & CR & "[ " & AddEventDialog.FileName & " ]", "RLC", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+        Se.LogName.Add(AddEventDialog.FileName)
+        Se.LogNameQual.Add(Eve.FileNameQual)
+        Se.LogPointRule.Add("")
+        Se.Round += 1
+        TotalRound.Text = Se.Round
+        PreRound.Text = Se.Round
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    Private Sub PreRemove_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreRemove.Click
+        Dim n As Integer = Val(PreRound.Text)
+        Se.LogName.RemoveAt(n)
+        Se.LogNameQual.RemoveAt(n)
+        Se.LogPointRule.RemoveAt(n)
+        Se.Round -= 1
+        TotalRound.Text = Se.Round
+        PreRound.Text = ""
+        PreRound.Text = Math.Min(n, Se.Round)
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    Private Sub AddSQLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddSQLog.Click
+        If OpenFileDialog3.ShowDialog() = Windows.Forms.DialogResult.OK Then
+            Se.LogNameQual(Val(PreRound.Text)) = OpenFileDialog3.FileName
+            PreQualFile.Text = OpenFileDialog3.FileName
+            SaveSFile.ForeColor = Color.Red
+        End If
+    End Sub
+
+    Private Sub RemoveSQLog_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RemoveSQLog.Click
+        Se.LogNameQual(Val(PreRound.Text)) = ""
+        PreQualFile.Text = ""
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    ''' <summary>
+    ''' Gives the shown round its own rule, starting from the base rule, or takes it away.
+    ''' </summary>
+    Private Sub EventRule_check_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EventRule_check.Click
+        If EventRule_check.Checked Then
+            Se.LogPointRule(Val(PreRound.Text)) = String.Join(",", Se.Point)
+        Else
+            Se.LogPointRule(Val(PreRound.Text)) = ""
+        End If
+        SaveSFile.ForeColor = Color.Red
+    End Sub
+
+    Private Sub EventRule_check_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles EventRule_check.CheckedChanged
+        Set_EventRule.Enabled = EventRule_check.Checked
+    End Sub
 End Class

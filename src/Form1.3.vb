@@ -682,4 +682,76 @@ Partial Public Class Form1
         Call FormatChange()
     End Sub
 
+    ''' <summary>
+    ''' Sets SaveFileNameBox to the page for the loaded log: the log's folder, or OutF_box when
+    ''' ChangeOutFolder is checked, then OutFormat with Form3's special words replaced, then ".html".
+    ''' </summary>
+    Private Sub FormatChange()
+        If Eve.Entry = 0 Then Exit Sub
+        Dim OutDir As String = Path.GetDirectoryName(Eve.FileName)
+        Dim LogName As String = Path.GetFileNameWithoutExtension(Eve.FileName)
+        Dim F1 As String = LogName
+        If ChangeOutFolder.Checked Then OutDir = OutF_box.Text
+        If F1.Contains("_") Then F1 = F1.Remove(F1.IndexOf("_"))
+        Dim FN As String = OutFormat.Text.Replace("%LOGFILE", LogName).Replace("%F1", F1)
+        FN = FN.Replace("%TIME", Format(Eve.StartDate, "HHmm")).Replace("%HOUR", Format(Eve.StartDate, "HH"))
+        FN = FN.Replace("%DATE", Format(Eve.StartDate, "yyyyMMdd")).Replace("%GAME", Eve.Title)
+        FN = FN.Replace("%YEAR", Format(Eve.StartDate, "yyyy")).Replace("%MONTH", Format(Eve.StartDate, "MM"))
+        FN = FN.Replace("%DAY", Format(Eve.StartDate, "dd")).Replace("%MIN", Format(Eve.StartDate, "mm"))
+        SaveFileNameBox.Text = Path.Combine(OutDir, FN.Replace("%TRACK", Eve.CourseDiscName) & ".html")
+    End Sub
+
+    ''' <summary>
+    ''' Switched on after every read and write; brings the output buttons back while a race is loaded.
+    ''' </summary>
+    Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
+        Timer1.Enabled = False
+        If LogFileNameBox.Text <> "" Then
+            ConvertButton.Enabled = True
+            ConvertManual.Enabled = True
+        End If
+    End Sub
+
+    Private Sub help1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles help1.Click
+        Form3.Show()
+    End Sub
+
+    Private Sub OutFormat_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OutFormat.TextChanged
+        FormatChange()
+    End Sub
+
+    Private Sub ChangeOutFolder_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeOutFolder.CheckedChanged
+        OutF_box.Enabled = ChangeOutFolder.Checked
+        set_OutF.Enabled = ChangeOutFolder.Checked
+        If ChangeOutFolder.Checked Then
+            OutF_box.BackColor = Color.FromKnownColor(KnownColor.Window)
+        Else
+            OutF_box.BackColor = Color.FromKnownColor(KnownColor.Control)
+        End If
+        FormatChange()
+    End Sub
+
+    Private Sub set_OutF_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles set_OutF.Click
+        If LogOutFolder.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            OutF_box.Text = LogOutFolder.SelectedPath
+            FormatChange()
+        End If
+    End Sub
+
+    Private Sub Inc_Style_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Inc_Style.CheckedChanged
+        StyleFile.Enabled = Inc_Style.Checked
+        StyleButton.Enabled = Inc_Style.Checked
+        If Inc_Style.Checked Then
+            StyleFile.BackColor = Color.FromKnownColor(KnownColor.Window)
+        Else
+            StyleFile.BackColor = Color.FromKnownColor(KnownColor.Control)
+        End If
+    End Sub
+
+    Private Sub StyleButton_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles StyleButton.Click
+        If SelectStyle.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
+            StyleFile.Text = SelectStyle.FileName
+        End If
+    End Sub
+
 End Class

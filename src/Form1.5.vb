@@ -625,4 +625,160 @@ Partial Public Class Form1
 
 #End Region
 
+#Region "Charts"
+
+    ''' <summary>
+    ''' The loaded title's row of GColor, in the row order of Readcfg and Config 1.
+    ''' </summary>
+    Private Function GraphColorRow() As Integer
+        Select Case Eve.Title
+            Case "GTR2" : Return 1
+            Case "GT Legends" : Return 2
+            Case "Race" : Return 3
+            Case "rFactor" : Return 4
+            Case "RACE 07" : Return 5
+            Case Else : Return 0
+        End Select
+    End Function
+
+    ''' <summary>
+    ''' A chart of the given size in the title's background colour, transparent with /ALPHA.
+    ''' </summary>
+    Private Function NewChart(ByVal Size As Point) As Bitmap
+        Dim Bmp As New Bitmap(Size.X, Size.Y)
+        Using G As Graphics = Graphics.FromImage(Bmp)
+            If AppConf.Graph_Transparent Then
+                G.Clear(Color.Transparent)
+            Else
+                G.Clear(Color.FromArgb(GColor(GraphColorRow(), 0) + &HFF000000))
+            End If
+        End Using
+        Return Bmp
+    End Function
+
+    ''' <summary>
+    ''' Draws the lap numbers along the top of a chart whose lap n sits at X0 + StepX * n.
+    ''' </summary>
+    Private Sub DrawLapScale(ByVal G As Graphics, ByVal F As Font, ByVal B As Brush, ByVal X0 As Integer, ByVal StepX As Integer, ByVal First As Integer)
+        For n As Integer = First To Eve.Lap Step Max(1, 24 \ StepX)
+            Dim W As Integer = TextRenderer.MeasureText(n.ToString, F).Width
+            G.DrawString(n.ToString, F, B, X0 + StepX * n - W \ 2, 2)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Order chart: the running order from OrderCalc lap by lap, positions 1 to Entry from the top,
+    ''' one line per driver in GetPenColor with his name at both ends. The start column is drawn
+    ''' from the qualifying order when Qual is True. Returns the size of the PNG written to FileName.
+    ''' </summary>
+    Private Function CreateGraph(ByVal FileName As String, ByVal Qual As Boolean) As Point
+        ' OrderCalc's last column is the Pl index, which is the finishing place only in this order.
+        Eve.Pl.Sort(AddressOf ComparePlFinishID)
+        Dim OL(,) As Integer = CType(OrderCalc(), Integer(,))
+        Dim F As New Font("Arial", 11, GraphicsUnit.Pixel)
+        Dim NameW As Integer = 0
+        For i As Integer = 1 To Eve.Entry
+            NameW = Max(NameW, TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width)
+        Next
+        Dim StepX As Integer = Max(8, 600 \ Eve.Lap)
+        Const StepY As Integer = 16
+        Dim X0 As Integer = NameW + 12
+        Const Y0 As Integer = 24
+        Dim First As Integer = If(Qual, 0, 1)
+        Dim Size As New Point(X0 + StepX * Eve.Lap + NameW + 12, Y0 + StepY * (Eve.Entry - 1) + 16)
+        Using Bmp As Bitmap = NewChart(Size), G As Graphics = Graphics.FromImage(Bmp), TextB As New SolidBrush(Color.FromArgb(GColor(GraphColorRow(), 1) + &HFF000000))
+            G.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            DrawLapScale(G, F, TextB, X0, StepX, First)
+            For i As Integer = 1 To Eve.Entry
+                ' Lap n's place is column n + 1; the line ends where the driver's laps end.
+                Dim Pts As New List(Of Point)
+                For n As Integer = First To Eve.Pl(i).Run
+                    Pts.Add(New Point(X0 + StepX * n, Y0 + StepY * (OL(i, n + 1) - 1)))
+                Next
+                If Pts.Count = 0 Then Continue For
+                Using P As New Pen(CType(GetPenColor(i), Color), 2)
+                    If Pts.Count > 1 Then G.DrawLines(P, Pts.ToArray)
+                End Using
+                Dim W As Integer = TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width
+                G.DrawString(Eve.Pl(i).Name, F, TextB, Pts(0).X - W - 4, Pts(0).Y - 7)
+                G.DrawString(Eve.Pl(i).Name, F, TextB, Pts(Pts.Count - 1).X + 4, Pts(Pts.Count - 1).Y - 7)
+            Next
+            Bmp.Save(FileName, Imaging.ImageFormat.Png)
+        End Using
+        Return Size
+    End Function
+
+    ''' <summary>
+    ''' Time-difference chart: how far each driver's elapsed time (TimeTable) lies behind the
+    ''' winner's average lap pace, lap by lap, growing downwards. The scale's maximum follows
+    ''' AppConf.TDG_VMode: 0 automatic, 1 every driver, 2 every driver on the winner's lap, 3 the
+    ''' winner's average lap, -N a fixed N seconds. Returns the size of the PNG written to FileName.
+    ''' </summary>
+    Private Function CreateAveTimeGraph(ByVal FileName As String) As Point
+        Eve.Pl.Sort(AddressOf ComparePlFinishID)
+        Dim Win As Person = Eve.Pl(1)
+        ' The pace line runs from the winner's end of lap 1 to his finish.
+        Dim Ave As Decimal = (Win.TimeTable(Win.Run + 1) - Win.TimeTable(2)) / (Win.Run - 1)
+        Dim Gap(Eve.Entry, Eve.Lap) As Decimal
+        Dim Known(Eve.Entry, Eve.Lap) As Boolean
+        Dim AllMax, LeadMax, VMin, VMax As Decimal
+        For i As Integer = 1 To Eve.Entry
+            For n As Integer = 1 To Eve.Pl(i).Run
+                ' OrderCalc fills missing times with 99900 and more.
+                Dim T As Decimal = Eve.Pl(i).TimeTable(n + 1)
+                If T > 0 And T < 99900 Then
+                    Known(i, n) = True
+                    Gap(i, n) = T - Win.TimeTable(2) - Ave * (n - 1)
+                    VMin = Min(VMin, Gap(i, n))
+                    AllMax = Max(AllMax, Gap(i, n))
+                    If Eve.Pl(i).Run = Eve.Lap Then LeadMax = Max(LeadMax, Gap(i, n))
+                End If
+            Next
+        Next
+        Select Case AppConf.TDG_VMode
+            Case Is < 0 : VMax = -AppConf.TDG_VMode
+            Case 1 : VMax = AllMax
+            Case 2 : VMax = LeadMax
+            Case 3 : VMax = Ave
+            Case Else : VMax = Min(AllMax, Ave * 2)
+        End Select
+        If VMax <= VMin Then VMax = VMin + 1
+
+        Dim F As New Font("Arial", 11, GraphicsUnit.Pixel)
+        Dim NameW As Integer = 0
+        For i As Integer = 1 To Eve.Entry
+            NameW = Max(NameW, TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width)
+        Next
+        Dim StepX As Integer = Max(8, 600 \ Eve.Lap)
+        Const X0 As Integer = 48
+        Const Y0 As Integer = 24
+        Const PlotH As Integer = 300
+        Dim Size As New Point(X0 + StepX * Eve.Lap + NameW + 12, Y0 + PlotH + 16)
+        Using Bmp As Bitmap = NewChart(Size), G As Graphics = Graphics.FromImage(Bmp), TextB As New SolidBrush(Color.FromArgb(GColor(GraphColorRow(), 1) + &HFF000000))
+            G.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
+            DrawLapScale(G, F, TextB, X0, StepX, 1)
+            G.DrawString(Format(VMin, "0.0") & "s", F, TextB, 2, Y0 - 7)
+            G.DrawString(Format(VMax, "0.0") & "s", F, TextB, 2, Y0 + PlotH - 7)
+            For i As Integer = 1 To Eve.Entry
+                Dim Pts As New List(Of Point)
+                For n As Integer = 1 To Eve.Pl(i).Run
+                    If Known(i, n) Then Pts.Add(New Point(X0 + StepX * n, Y0 + CInt(Min((Gap(i, n) - VMin) / (VMax - VMin), 2) * PlotH)))
+                Next
+                If Pts.Count = 0 Then Continue For
+                ' Lines below the scale's maximum are cut at the bottom of the chart.
+                G.SetClip(New Rectangle(0, 0, Size.X, Y0 + PlotH + 1))
+                Using P As New Pen(CType(GetPenColor(i), Color), 2)
+                    If Pts.Count > 1 Then G.DrawLines(P, Pts.ToArray)
+                End Using
+                G.ResetClip()
+                Dim Last As Point = Pts(Pts.Count - 1)
+                G.DrawString(Eve.Pl(i).Name, F, TextB, Last.X + 4, Min(Last.Y, Y0 + PlotH) - 7)
+            Next
+            Bmp.Save(FileName, Imaging.ImageFormat.Png)
+        End Using
+        Return Size
+    End Function
+
+#End Region
+
 End Class

@@ -254,7 +254,7 @@ Partial Public Class Form1
 
                                     ' This is written before the Laps line itself, so the new
                                     ' QualTime lands just above Laps.
-                                    SW.WriteLine("QualTime=" & GetTimeString(Eve.Pl(N1).QualTime, Eve.Title))
+                                    SW.WriteLine("QualTime=" & GetTimeString(Eve.Pl(N1).QualTime / 10000, Eve.Title))
                                 End If
                                 editflag = False
                                 Driver = Nothing

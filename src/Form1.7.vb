@@ -653,4 +653,52 @@ Partial Public Class Form1
         End If
         Return Fi
     End Function
+
+    ''' <summary>
+    ''' The chart file name as written into an img src: escaped so that it stays a working relative
+    ''' address with spaces or characters that HTML or URLs reserve.
+    ''' </summary>
+    Private Function FileName_check(ByVal FileName As String) As String
+        Return Uri.EscapeDataString(FileName)
+    End Function
+
+    ''' <summary>
+    ''' Warns when the page's folder lacks the title's stylesheet while the program's folder has it.
+    ''' </summary>
+    Private Sub check_css()
+        Dim OutCSS As String = Path.Combine(Path.GetDirectoryName(Eve.OutName), Eve.CSSName)
+        If Not File.Exists(OutCSS) And File.Exists(AppConf.ProgPath & Eve.CSSName) Then
+            MessageBox.Show(String.Format("出力先にスタイルシートがありません{0}[ {1} ]{0}{0}[ {2} ]をコピーしてください", CR, OutCSS, AppConf.ProgPath & Eve.CSSName), "RLC", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Writes the final result table as CSV: its head, then one row per driver in finishing order,
+    ''' and with AppConf.AddReplayLink the replay file that RepSearch copied beside the page.
+    ''' </summary>
+    Private Sub plusCSV(ByVal CSVName As String)
+        Dim Rows As New List(Of List(Of String))
+        For Each TR As RegularExpressions.Match In RegularExpressions.Regex.Matches(make_Final(), "<tr[^>]*>(.*?)</tr>", RegularExpressions.RegexOptions.Singleline)
+            Dim Cells As New List(Of String)
+            For Each TD As RegularExpressions.Match In RegularExpressions.Regex.Matches(TR.Groups(1).Value, "<td([^>]*)>(.*?)</td>", RegularExpressions.RegexOptions.Singleline)
+                Cells.Add(Net.WebUtility.HtmlDecode(RegularExpressions.Regex.Replace(TD.Groups(2).Value, "<[^>]+>", " ")).Trim)
+                ' The Gap head spans the two gap columns.
+                If TD.Groups(1).Value.Contains("rowspan=""2"" colspan=""2""") Then Cells.Add(Cells(Cells.Count - 1))
+            Next
+            Rows.Add(Cells)
+        Next
+        ' The head's Position cell spans the Finish and Start cells of its second row.
+        Rows(0).RemoveAt(0)
+        Rows(0).InsertRange(0, Rows(1))
+        Rows.RemoveAt(1)
+        Dim RepFile As String = Path.ChangeExtension(Eve.OutName, ".vcr")
+        If AppConf.AddReplayLink And File.Exists(RepFile) Then
+            Rows.Add(New List(Of String)(New String() {"Replay", Path.GetFileName(RepFile)}))
+        End If
+        Using SW As New StreamWriter(CSVName)
+            For Each Cells As List(Of String) In Rows
+                SW.WriteLine(String.Join(",", Cells.Select(Function(C) """" & C.Replace("""", """""") & """")))
+            Next
+        End Using
+    End Sub
 End Class
