@@ -1,0 +1,121 @@
+Imports System.Reflection
+Imports WindowsApplication1
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Test helpers: the program's main window as its own start makes it, the test logs in a folder
+''' of their own, and answers for the dialogs that the program opens.
+''' </summary>
+Friend Module Program
+    ''' <summary>The program's folder, where its settings and track-name files live.</summary>
+    Friend ReadOnly ProgPath As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ''' <summary>
+    ''' Shows a new main window, which runs Form1_Load. Settings are the given RLC_ini.xml text, or
+    ''' an empty settings file so that no first-start message is shown.
+    ''' </summary>
+    Friend Function Start(Optional ByVal Settings As String = "<RLC_setup version=""1.0"" />") As Form1
+        WindowsApplication1.My.MyProject.Forms.Form1 = Nothing
+        File.Delete(ProgPath & "RLC_trackname.xml")
+        File.WriteAllText(ProgPath & "RLC_ini.xml", Settings)
+        Dim F As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
+        F.Show()
+        Application.DoEvents()
+        Return F
+    End Function
+
+    ''' <summary>A new folder holding a copy of the test logs; ends with the path separator.</summary>
+    Friend Function Logs() As String
+        Dim Dir As String = Path.Combine(Path.GetTempPath(), "rlc-" & Guid.NewGuid.ToString("N")) & Path.DirectorySeparatorChar
+        Directory.CreateDirectory(Dir)
+        For Each F As String In Directory.GetFiles(ProgPath & "data")
+            File.Copy(F, Dir & Path.GetFileName(F))
+        Next
+        Return Dir
+    End Function
+
+    ''' <summary>Opens a log with the Race tab's Browse button, answering its dialogs.</summary>
+    Friend Function Browse(ByVal F As Form1, ByVal Log As String, ByVal ParamArray More() As Object) As List(Of String)
+        Return Answer(Sub() F.OpenButton.PerformClick(), New Object() {Log}.Concat(More).ToArray)
+    End Function
+
+    ''' <summary>Lets the window handle its messages until Ready holds, as when the user waits.</summary>
+    Friend Sub WaitFor(ByVal Ready As Func(Of Boolean))
+        Dim Until As Date = Now.AddSeconds(5)
+        Do Until Ready() Or Now > Until
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs Act and answers, in order, each dialog it opens: a message box by the button whose text
+    ''' is the answer, a file dialog by entering the answer as the file name, any other window by
+    ''' an Action(Of Form). Returns the texts of the message boxes. A dialog beyond the answers is
+    ''' closed and reported, so that no test waits for ever.
+    ''' </summary>
+    Friend Function Answer(ByVal Act As Action, ByVal ParamArray Answers() As Object) As List(Of String)
+        Dim Said As New List(Of String)
+        Dim Left As New Queue(Of Object)(Answers)
+        Dim T As New Timer With {.Interval = 100}
+        AddHandler T.Tick,
+            Sub()
+                Dim Dialog As Form = Nothing
+                For Each Open As Form In Application.OpenForms
+                    If Open.Modal And Open.Visible Then Dialog = Open
+                Next
+                If Dialog Is Nothing Then Exit Sub
+                T.Stop()
+                Dim Kind As String = Dialog.GetType.Name
+                If Kind = "MessageBoxForm" Then
+                    Said.Add(CStr(Dialog.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)))
+                End If
+                Dim A As Object = If(Left.Count > 0, Left.Dequeue, Nothing)
+                If A Is Nothing Then
+                    Said.Add("UNEXPECTED " & Dialog.Text)
+                    Dialog.Close()
+                ElseIf TypeOf A Is Action(Of Form) Then
+                    CType(A, Action(Of Form))(Dialog)
+                ElseIf Kind = "MessageBoxForm" Then
+                    Click(Dialog, CStr(A))
+                Else
+                    For Each Box As ComboBox In Controls(Of ComboBox)(Dialog)
+                        If Box.DropDownStyle = ComboBoxStyle.DropDown Then Box.Text = CStr(A)
+                    Next
+                    Click(Dialog, "Open", "Save")
+                End If
+                T.Start()
+            End Sub
+        T.Start()
+        Try
+            Act()
+        Finally
+            T.Stop()
+            T.Dispose()
+        End Try
+        Return Said
+    End Function
+
+    ''' <summary>Clicks the first button of Owner whose text is one of Texts.</summary>
+    Friend Sub Click(ByVal Owner As Control, ByVal ParamArray Texts() As String)
+        For Each B As Button In Controls(Of Button)(Owner)
+            If Texts.Contains(B.Text.Replace("&", "")) Then B.PerformClick() : Exit Sub
+        Next
+        Throw New ArgumentException("no button " & String.Join("/", Texts))
+    End Sub
+
+    Friend Function Controls(Of T As Control)(ByVal Owner As Control) As List(Of T)
+        Dim Found As New List(Of T)
+        For Each C As Control In Owner.Controls
+            If TypeOf C Is T Then Found.Add(CType(C, T))
+            Found.AddRange(Controls(Of T)(C))
+        Next
+        Return Found
+    End Function
+
+    ''' <summary>Calls a handler of the program that only a click or key would raise.</summary>
+    Friend Sub Raise(ByVal F As Form1, ByVal Handler As String)
+        GetType(Form1).GetMethod(Handler, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(F, New Object() {F, EventArgs.Empty})
+    End Sub
+End Module
