@@ -12,13 +12,21 @@ Friend Module Program
     Friend ReadOnly ProgPath As String = AppDomain.CurrentDomain.BaseDirectory
 
     ''' <summary>
-    ''' Shows a new main window, which runs Form1_Load. Settings are the given RLC_ini.xml text, or
-    ''' an empty settings file so that no first-start message is shown.
+    ''' Shows a new main window, which runs Form1_Load. Settings are the given RLC_ini.xml text, by
+    ''' default an empty one so that no first-start message is shown; Nothing keeps the file there.
     ''' </summary>
     Friend Function Start(Optional ByVal Settings As String = "<RLC_setup version=""1.0"" />") As Form1
-        WindowsApplication1.My.MyProject.Forms.Form1 = Nothing
-        File.Delete(ProgPath & "RLC_trackname.xml")
-        File.WriteAllText(ProgPath & "RLC_ini.xml", Settings)
+        With WindowsApplication1.My.MyProject.Forms
+            .Form1 = Nothing
+            .Form3 = Nothing
+            .Form4 = Nothing
+            .Form5 = Nothing
+            .Form6 = Nothing
+        End With
+        If Settings IsNot Nothing Then
+            File.Delete(ProgPath & "RLC_trackname.xml")
+            File.WriteAllText(ProgPath & "RLC_ini.xml", Settings)
+        End If
         Dim F As Form1 = WindowsApplication1.My.MyProject.Forms.Form1
         F.Show()
         Application.DoEvents()
@@ -83,7 +91,7 @@ Friend Module Program
                     For Each Box As ComboBox In Controls(Of ComboBox)(Dialog)
                         If Box.DropDownStyle = ComboBoxStyle.DropDown Then Box.Text = CStr(A)
                     Next
-                    Click(Dialog, "Open", "Save")
+                    Click(Dialog, "Open", "Save", "OK")
                 End If
                 T.Start()
             End Sub
