@@ -67,8 +67,10 @@ Friend Module Program
         Dim Said As New List(Of String)
         Dim Left As New Queue(Of Object)(Answers)
         Dim T As New Timer With {.Interval = 100}
+        Dim Posted As Boolean
         AddHandler T.Tick,
             Sub()
+                If Posted Then Exit Sub
                 Dim Dialog As Form = Nothing
                 For Each Open As Form In Application.OpenForms
                     If Open.Modal And Open.Visible Then Dialog = Open
@@ -80,20 +82,26 @@ Friend Module Program
                     Said.Add(CStr(Dialog.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)))
                 End If
                 Dim A As Object = If(Left.Count > 0, Left.Dequeue, Nothing)
-                If A Is Nothing Then
-                    Said.Add("UNEXPECTED " & Dialog.Text)
-                    Dialog.Close()
-                ElseIf TypeOf A Is Action(Of Form) Then
-                    CType(A, Action(Of Form))(Dialog)
-                ElseIf Kind = "MessageBoxForm" Then
-                    Click(Dialog, CStr(A))
-                Else
-                    For Each Box As ComboBox In Controls(Of ComboBox)(Dialog)
-                        If Box.DropDownStyle = ComboBoxStyle.DropDown Then Box.Text = CStr(A)
-                    Next
-                    Click(Dialog, "Open", "Save", "OK")
-                End If
+                ' Answered once this tick is over, so that a dialog the answer opens is answered too.
                 T.Start()
+                Posted = True
+                Dialog.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Posted = False
+                        If A Is Nothing Then
+                            Said.Add("UNEXPECTED " & Dialog.Text)
+                            Dialog.Close()
+                        ElseIf TypeOf A Is Action(Of Form) Then
+                            CType(A, Action(Of Form))(Dialog)
+                        ElseIf Kind = "MessageBoxForm" Then
+                            Click(Dialog, CStr(A))
+                        Else
+                            For Each Box As ComboBox In Controls(Of ComboBox)(Dialog)
+                                If Box.DropDownStyle = ComboBoxStyle.DropDown Then Box.Text = CStr(A)
+                            Next
+                            Click(Dialog, "Open", "Save", "OK")
+                        End If
+                    End Sub))
             End Sub
         T.Start()
         Try
@@ -121,6 +129,11 @@ Friend Module Program
         Next
         Return Found
     End Function
+
+    ''' <summary>Clicks a check box as the mouse does: it turns, then its Click handlers run.</summary>
+    Friend Sub ClickBox(ByVal Box As CheckBox)
+        GetType(CheckBox).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Box, New Object() {EventArgs.Empty})
+    End Sub
 
     ''' <summary>Calls a handler of the program that only a click or key would raise.</summary>
     Friend Sub Raise(ByVal F As Form1, ByVal Handler As String)
