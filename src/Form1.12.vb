@@ -830,20 +830,12 @@ Partial Public Class Form1
         PreRemove.Enabled = Shown
         AddSQLog.Enabled = Shown
         EventRule_check.Enabled = Shown
-        If Shown Then
-            PreLogFile.BackColor = Color.FromKnownColor(KnownColor.Window)
-        Else
-            PreLogFile.BackColor = Color.FromKnownColor(KnownColor.Control)
-        End If
+        PathBoxColor(PreLogFile, Shown)
     End Sub
 
     Private Sub PreQualFile_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreQualFile.TextChanged
         RemoveSQLog.Enabled = PreQualFile.Text <> ""
-        If PreQualFile.Text = "" Then
-            PreQualFile.BackColor = Color.FromKnownColor(KnownColor.Control)
-        Else
-            PreQualFile.BackColor = Color.FromKnownColor(KnownColor.Window)
-        End If
+        PathBoxColor(PreQualFile, RemoveSQLog.Enabled)
     End Sub
 
     ''' <summary>

@@ -723,11 +723,7 @@ Partial Public Class Form1
     Private Sub ChangeOutFolder_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ChangeOutFolder.CheckedChanged
         OutF_box.Enabled = ChangeOutFolder.Checked
         set_OutF.Enabled = ChangeOutFolder.Checked
-        If ChangeOutFolder.Checked Then
-            OutF_box.BackColor = Color.FromKnownColor(KnownColor.Window)
-        Else
-            OutF_box.BackColor = Color.FromKnownColor(KnownColor.Control)
-        End If
+        PathBoxColor(OutF_box, ChangeOutFolder.Checked)
         FormatChange()
     End Sub
 
@@ -741,10 +737,17 @@ Partial Public Class Form1
     Private Sub Inc_Style_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Inc_Style.CheckedChanged
         StyleFile.Enabled = Inc_Style.Checked
         StyleButton.Enabled = Inc_Style.Checked
-        If Inc_Style.Checked Then
-            StyleFile.BackColor = Color.FromKnownColor(KnownColor.Window)
+        PathBoxColor(StyleFile, Inc_Style.Checked)
+    End Sub
+
+    ''' <summary>
+    ''' A path box shows the window colour while it is in use, as Readcfg shows it, and is greyed otherwise.
+    ''' </summary>
+    Private Sub PathBoxColor(ByVal Box As TextBox, ByVal Used As Boolean)
+        If Used Then
+            Box.BackColor = Color.FromKnownColor(KnownColor.Window)
         Else
-            StyleFile.BackColor = Color.FromKnownColor(KnownColor.Control)
+            Box.BackColor = Color.FromKnownColor(KnownColor.Control)
         End If
     End Sub
 

@@ -627,6 +627,8 @@ Partial Public Class Form1
 
 #Region "Charts"
 
+    Private ReadOnly ChartFont As New Font("Arial", 11, GraphicsUnit.Pixel)
+
     ''' <summary>
     ''' The loaded title's row of GColor, in the row order of Readcfg and Config 1.
     ''' </summary>
@@ -659,10 +661,10 @@ Partial Public Class Form1
     ''' <summary>
     ''' Draws the lap numbers along the top of a chart whose lap n sits at X0 + StepX * n.
     ''' </summary>
-    Private Sub DrawLapScale(ByVal G As Graphics, ByVal F As Font, ByVal B As Brush, ByVal X0 As Integer, ByVal StepX As Integer, ByVal First As Integer)
+    Private Sub DrawLapScale(ByVal G As Graphics, ByVal B As Brush, ByVal X0 As Integer, ByVal StepX As Integer, ByVal First As Integer)
         For n As Integer = First To Eve.Lap Step Max(1, 24 \ StepX)
-            Dim W As Integer = TextRenderer.MeasureText(n.ToString, F).Width
-            G.DrawString(n.ToString, F, B, X0 + StepX * n - W \ 2, 2)
+            Dim W As Integer = TextRenderer.MeasureText(n.ToString, ChartFont).Width
+            G.DrawString(n.ToString, ChartFont, B, X0 + StepX * n - W \ 2, 2)
         Next
     End Sub
 
@@ -675,11 +677,7 @@ Partial Public Class Form1
         ' OrderCalc's last column is the Pl index, which is the finishing place only in this order.
         Eve.Pl.Sort(AddressOf ComparePlFinishID)
         Dim OL(,) As Integer = CType(OrderCalc(), Integer(,))
-        Dim F As New Font("Arial", 11, GraphicsUnit.Pixel)
-        Dim NameW As Integer = 0
-        For i As Integer = 1 To Eve.Entry
-            NameW = Max(NameW, TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width)
-        Next
+        Dim NameW As Integer = Enumerable.Range(1, Eve.Entry).Max(Function(i) TextRenderer.MeasureText(Eve.Pl(i).Name, ChartFont).Width)
         Dim StepX As Integer = Max(8, 600 \ Eve.Lap)
         Const StepY As Integer = 16
         Dim X0 As Integer = NameW + 12
@@ -688,7 +686,7 @@ Partial Public Class Form1
         Dim Size As New Point(X0 + StepX * Eve.Lap + NameW + 12, Y0 + StepY * (Eve.Entry - 1) + 16)
         Using Bmp As Bitmap = NewChart(Size), G As Graphics = Graphics.FromImage(Bmp), TextB As New SolidBrush(Color.FromArgb(GColor(GraphColorRow(), 1) + &HFF000000))
             G.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-            DrawLapScale(G, F, TextB, X0, StepX, First)
+            DrawLapScale(G, TextB, X0, StepX, First)
             For i As Integer = 1 To Eve.Entry
                 ' Lap n's place is column n + 1; the line ends where the driver's laps end.
                 Dim Pts As New List(Of Point)
@@ -699,9 +697,9 @@ Partial Public Class Form1
                 Using P As New Pen(CType(GetPenColor(i), Color), 2)
                     If Pts.Count > 1 Then G.DrawLines(P, Pts.ToArray)
                 End Using
-                Dim W As Integer = TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width
-                G.DrawString(Eve.Pl(i).Name, F, TextB, Pts(0).X - W - 4, Pts(0).Y - 7)
-                G.DrawString(Eve.Pl(i).Name, F, TextB, Pts(Pts.Count - 1).X + 4, Pts(Pts.Count - 1).Y - 7)
+                Dim W As Integer = TextRenderer.MeasureText(Eve.Pl(i).Name, ChartFont).Width
+                G.DrawString(Eve.Pl(i).Name, ChartFont, TextB, Pts(0).X - W - 4, Pts(0).Y - 7)
+                G.DrawString(Eve.Pl(i).Name, ChartFont, TextB, Pts(Pts.Count - 1).X + 4, Pts(Pts.Count - 1).Y - 7)
             Next
             Bmp.Save(FileName, Imaging.ImageFormat.Png)
         End Using
@@ -744,11 +742,7 @@ Partial Public Class Form1
         End Select
         If VMax <= VMin Then VMax = VMin + 1
 
-        Dim F As New Font("Arial", 11, GraphicsUnit.Pixel)
-        Dim NameW As Integer = 0
-        For i As Integer = 1 To Eve.Entry
-            NameW = Max(NameW, TextRenderer.MeasureText(Eve.Pl(i).Name, F).Width)
-        Next
+        Dim NameW As Integer = Enumerable.Range(1, Eve.Entry).Max(Function(i) TextRenderer.MeasureText(Eve.Pl(i).Name, ChartFont).Width)
         Dim StepX As Integer = Max(8, 600 \ Eve.Lap)
         Const X0 As Integer = 48
         Const Y0 As Integer = 24
@@ -756,9 +750,9 @@ Partial Public Class Form1
         Dim Size As New Point(X0 + StepX * Eve.Lap + NameW + 12, Y0 + PlotH + 16)
         Using Bmp As Bitmap = NewChart(Size), G As Graphics = Graphics.FromImage(Bmp), TextB As New SolidBrush(Color.FromArgb(GColor(GraphColorRow(), 1) + &HFF000000))
             G.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
-            DrawLapScale(G, F, TextB, X0, StepX, 1)
-            G.DrawString(Format(VMin, "0.0") & "s", F, TextB, 2, Y0 - 7)
-            G.DrawString(Format(VMax, "0.0") & "s", F, TextB, 2, Y0 + PlotH - 7)
+            DrawLapScale(G, TextB, X0, StepX, 1)
+            G.DrawString(Format(VMin, "0.0") & "s", ChartFont, TextB, 2, Y0 - 7)
+            G.DrawString(Format(VMax, "0.0") & "s", ChartFont, TextB, 2, Y0 + PlotH - 7)
             For i As Integer = 1 To Eve.Entry
                 Dim Pts As New List(Of Point)
                 For n As Integer = 1 To Eve.Pl(i).Run
@@ -772,7 +766,7 @@ Partial Public Class Form1
                 End Using
                 G.ResetClip()
                 Dim Last As Point = Pts(Pts.Count - 1)
-                G.DrawString(Eve.Pl(i).Name, F, TextB, Last.X + 4, Min(Last.Y, Y0 + PlotH) - 7)
+                G.DrawString(Eve.Pl(i).Name, ChartFont, TextB, Last.X + 4, Min(Last.Y, Y0 + PlotH) - 7)
             Next
             Bmp.Save(FileName, Imaging.ImageFormat.Png)
         End Using

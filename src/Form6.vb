@@ -26,8 +26,9 @@ Public Class Form6
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         refe()
-        ' Hidden, not closed, so this instance is shown again.
-        Me.Hide()
+        ' Setting the result hides the dialog without closing it, so this instance is shown again; Hide()
+        ' left the main window disabled under Mono.
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
     End Sub
 
     Friend Sub refe()
@@ -82,7 +83,7 @@ Public Class Form6
         ' Red marks the settings as changed but not yet saved.
         Form1.SaveSFile.ForeColor = Color.Red
         Beep()
-        Me.Hide()
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
     End Sub
 
     Private Sub Poin1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _

@@ -6,9 +6,13 @@ Public Class RaceTests
 
     <Fact>
     Public Sub StartReadsTheSettingsFile()
-        Dim F = Start("<RLC_setup version=""1.0""><FileNameFormat value=""%GAME_%DATE"" /><OutFormat value=""HTML4.01S"" />" &
+        ' Under its former name, which the start renames.
+        File.Delete(ProgPath & "RLC_ini.xml")
+        File.WriteAllText(ProgPath & "RLC_setthing.xml", "<RLC_setup version=""1.0""><FileNameFormat value=""%GAME_%DATE"" /><OutFormat value=""HTML4.01S"" />" &
                       "<TimeGraph AutoOut=""False"" x-axis=""-15"" /><GraphColor game=""GTR2"" text=""112233"" background=""445566"" />" &
                       "<GameInstallPath game=""GTR2"" path=""/games/gtr2/"" /></RLC_setup>")
+        Dim F = Start(Nothing)
+        Assert.False(File.Exists(ProgPath & "RLC_setthing.xml"))
         Assert.Equal("%GAME_%DATE", F.OutFormat.Text)
         Assert.True(F.OutHT4.Checked)
         Assert.True(F.TG5.Checked)
@@ -21,6 +25,39 @@ Public Class RaceTests
         Assert.Equal("Browse", F.OpenButton.Text)
         Dim Tracks = Xml.Linq.XDocument.Load(ProgPath & "RLC_trackname.xml")
         Assert.Equal({"GTR", "GT Legends", "GTR2", "Race", "RACE 07", "rFactor"}, Tracks.Root.Elements("game").Select(Function(G) G.Attribute("name").Value))
+    End Sub
+
+    <Fact>
+    Public Sub StartConvertsTheOldSettingsAndCarImageFiles()
+        For Each Old In {"RLC_ini.xml", "RLC_trackname.xml"}
+            File.Delete(ProgPath & Old)
+        Next
+        File.WriteAllLines(ProgPath & "RLC.ini", {"[General]", "FileFormat=""%GAME_%LOGFILE""", "GraphColor2=102030,405060", "TimeGraph_Xaxis=2",
+                                                  "[GTR2_TrackName]", """2003_Monza"",""Monza Circuit""", "[END]"})
+        File.WriteAllLines(ProgPath & "RLC_image.ini", {"[GTR2_Carimage]", """Ferrari 550 Maranello@Team A"",""img/ferrari.jpg""", """Lister Storm"",""img/lister.jpg""", "[END]"})
+        Try
+            Dim F As Form1 = Nothing
+            Dim Said = Answer(Sub() F = Start(Nothing), "OK", "OK")
+            Assert.Contains("RLC_image.xml", Said(0))
+            Assert.Contains("RLC_trackname.xml", Said(1))
+            Assert.Equal("%GAME_%LOGFILE", F.OutFormat.Text)
+            Assert.Equal({&H102030, &H405060, 2}, {F.GColor(1, 0), F.GColor(1, 1), F.AppConf.TDG_VMode})
+            Assert.True(F.Advance.Enabled)
+            F.Advance.Checked = True
+            Dim D = Logs()
+            Browse(F, D & "gtr2_race.txt")
+            Assert.Equal("Monza Circuit", F.TrackBox.Text)
+            WaitFor(Function() F.ConvertButton.Enabled)
+            F.ConvertButton.PerformClick()
+            Dim Page = File.ReadAllText(D & "GTR2_gtr2_race.html")
+            Assert.Contains("<table summary=""Race results"" style=""background-image:url('img/ferrari.jpg')"">", Page)
+            Assert.Contains("<table summary=""Qualifying"" style=""background-image:url('img/lister.jpg')"">", Page)
+            Assert.Contains("RLC_ini.xml", Answer(Sub() F.Close(), "OK").Single)
+            Assert.False(File.Exists(ProgPath & "RLC.ini"))
+            Assert.Contains("<FileNameFormat value=""%GAME_%LOGFILE"" />", File.ReadAllText(ProgPath & "RLC_ini.xml"))
+        Finally
+            File.Delete(ProgPath & "RLC_image.xml")
+        End Try
     End Sub
 
     <Fact>
@@ -58,6 +95,23 @@ Public Class RaceTests
         Assert.Empty(Answer(Sub() F.RemoveQLog_Race.PerformClick()))
         Assert.Equal("", F.QualFileNameBox.Text)
         Assert.Equal("", F.PoleBox.Text)
+
+        F.Load_rfq.Checked = False
+        Browse(F, D & "2026_08_01_20_00_00-99R1.xml")
+        Assert.Equal("", F.PoleBox.Text)
+        Said = Answer(Sub() F.AddQlog.PerformClick(), D & "2026_08_01_19_30_00-99Q.xml", "OK")
+        Assert.Equal("たぶん予選データを正常に読み込みました", Said.Single)
+        Assert.Equal("Lena", F.PoleBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub QualifyingLogOfAnotherEventIsRefused()
+        Dim F = Start()
+        Dim D = Logs()
+        Browse(F, D & "race07_race.txt")
+        Dim Said = Answer(Sub() F.AddQlog.PerformClick(), D & "gtr2_race.txt", "OK")
+        Assert.Equal("レースログと同じイベントの予選ログを指定してください", Said.Single)
+        Assert.Equal("", F.QualFileNameBox.Text)
     End Sub
 
     <Fact>
@@ -137,7 +191,7 @@ Public Class RaceTests
         Next
         File.WriteAllText(App & "RLC_ini.xml", "<RLC_setup version=""1.0"" />")
         Dim Run = Process.Start(New ProcessStartInfo("mono", "WindowsApplication1.exe /CSV /HT4 """ & App & "gtr2_race.txt""") With {.WorkingDirectory = App, .UseShellExecute = False})
-        Dim Found = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name ""RLC Quick Mode""") With {.UseShellExecute = False})
+        Dim Found = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name ""RLC Quick Mode""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
         Assert.True(Found.WaitForExit(60000))
         Process.Start("xdotool", "key Return").WaitForExit()
         Assert.True(Run.WaitForExit(30000))
@@ -155,13 +209,17 @@ Public Class RaceTests
         Browse(F, D & "gtr2_race.txt")
         F.OutFormat.Text = "%GAME-%DATE-%TIME-%TRACK-%F1-%YEAR.%MONTH.%DAY.%HOUR.%MIN-%LOGFILE"
         Assert.Equal(D & "GTR2-20260801-2015-2003_Monza-gtr2-2026.08.01.20.15-gtr2_race.html", F.SaveFileNameBox.Text)
-        Dim Out = Logs()
+        Dim Out = D & "out" & PS
+        Directory.CreateDirectory(Out)
         F.ChangeOutFolder.Checked = True
         Assert.True(F.set_OutF.Enabled)
         F.LogOutFolder.SelectedPath = Out.TrimEnd(PS)
         Answer(Sub() F.set_OutF.PerformClick(), "OK")
         Assert.Equal(Out.TrimEnd(PS), F.OutF_box.Text)
         Assert.Equal(Out & "GTR2-20260801-2015-2003_Monza-gtr2-2026.08.01.20.15-gtr2_race.html", F.SaveFileNameBox.Text)
+        WaitFor(Function() F.ConvertButton.Enabled)
+        Assert.Contains("ログファイルもコピーしますか", Answer(Sub() F.ConvertButton.PerformClick(), "Yes").Single)
+        Assert.True(File.Exists(Out & "gtr2_race.txt"))
         F.help1.PerformClick()
         Assert.True(WindowsApplication1.My.MyProject.Forms.Form3.Visible)
     End Sub
@@ -176,11 +234,13 @@ Public Class RaceTests
         File.SetLastWriteTime(D & "replays" & PS & "monza.vcr", #8/1/2026 8:25:00 PM#)
         F.ReplayLink.Checked = True
         F.ReplayFolder.Text = D & "replays"
+        F.CSVout = True
         Browse(F, D & "gtr2_race.txt")
         WaitFor(Function() F.ConvertButton.Enabled)
         Assert.Empty(Answer(Sub() F.ConvertButton.PerformClick()))
         Assert.Contains("<a href=""gtr2_race.vcr"">", File.ReadAllText(D & "gtr2_race.html"))
         Assert.Equal("replay", File.ReadAllText(D & "gtr2_race.vcr"))
+        Assert.Equal("""Replay"",""gtr2_race.vcr""", File.ReadLines(D & "gtr2_race.csv").Last)
     End Sub
 
     <Fact>
