@@ -797,10 +797,10 @@ Partial Public Class Form1
         For Each C As Control In New Control() {PreLogFile, PreQualFile, PreTrack, PreDate, PreWinner, PreLap, PreEntry}
             C.Text = ""
         Next
+        EventRule_check.Checked = n >= 1 AndAlso n <= Se.Round AndAlso Se.LogPointRule(n) <> ""
         If n < 1 Or n > Se.Round Then Exit Sub
         PreLogFile.Text = Se.LogName(n)
         PreQualFile.Text = Se.LogNameQual(n)
-        EventRule_check.Checked = Se.LogPointRule(n) <> ""
         If File.Exists(Se.LogName(n)) Then
             LogFileNameBox.Text = Se.LogName(n)
             ReadLog(False, False, True, False)
