@@ -24,7 +24,10 @@ Friend Module Program
             .Form6 = Nothing
         End With
         If Settings IsNot Nothing Then
-            File.Delete(ProgPath & "RLC_trackname.xml")
+            ' Files of the former formats, which the start converts with a message each.
+            For Each Old In {"RLC.ini", "RLC_image.ini", "RLC_setthing.xml", "RLC_image.xml", "RLC_trackname.xml"}
+                File.Delete(ProgPath & Old)
+            Next
             File.WriteAllText(ProgPath & "RLC_ini.xml", Settings)
         End If
         Dim F As Form1 = WindowsApplication1.My.MyProject.Forms.Form1

@@ -56,7 +56,9 @@ Public Class RaceTests
             Assert.False(File.Exists(ProgPath & "RLC.ini"))
             Assert.Contains("<FileNameFormat value=""%GAME_%LOGFILE"" />", File.ReadAllText(ProgPath & "RLC_ini.xml"))
         Finally
-            File.Delete(ProgPath & "RLC_image.xml")
+            For Each Old In {"RLC.ini", "RLC_image.ini", "RLC_image.xml"}
+                File.Delete(ProgPath & Old)
+            Next
         End Try
     End Sub
 
