@@ -1,5 +1,3 @@
-Imports WindowsApplication1
-
 ''' <summary>The order chart and the time-difference chart, each drawn through Make_HTML.</summary>
 Public Class ChartTests
     Private ReadOnly Red As Integer = Color.Red.ToArgb

@@ -1,6 +1,3 @@
-Imports System.Reflection
-Imports WindowsApplication1
-
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ''' <summary>

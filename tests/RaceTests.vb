@@ -1,5 +1,3 @@
-Imports WindowsApplication1
-
 ''' <summary>The Race tab and the settings, each job from the program's own start.</summary>
 Public Class RaceTests
     Private ReadOnly PS As Char = Path.DirectorySeparatorChar
