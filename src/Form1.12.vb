@@ -807,7 +807,7 @@ Partial Public Class Form1
             If Eve.Entry > 0 Then
                 If Se.LogNameQual(n) <> "" Then AddRead_Qual(Se.LogNameQual(n))
                 PreTrack.Text = Eve.CourseFullName
-                PreDate.Text = Format(Eve.StartDate, "yyyy.MM/dd HH:mm")
+                PreDate.Text = Format(Eve.StartDate, "yyyy.MM/dd")
                 PreWinner.Text = Eve.Pl(Eve.PosFinish(1)).Name
                 PreLap.Text = Eve.Lap
                 PreEntry.Text = Eve.Entry
