@@ -197,7 +197,7 @@ Public Class RaceTests
         Assert.True(Run.WaitForExit(30000))
         Dim Page = File.ReadAllText(App & "gtr2_race.html")
         Assert.StartsWith("<!DOCTYPE HTML PUBLIC", Page)
-        Assert.Contains("RaceLog Converter Version", Page)
+        Assert.Matches(" Version\d+\.\d+\.\d+ -->", Page)
         Assert.True(File.Exists(App & "gtr2_race.csv"))
         Assert.Contains("<FileNameFormat value=""%LOGFILE"" />", File.ReadAllText(App & "RLC_ini.xml"))
     End Sub
