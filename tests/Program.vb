@@ -20,6 +20,9 @@ Friend Module Program
             .Form5 = Nothing
             .Form6 = Nothing
         End With
+        ' The fonts of the windows just closed are freed now, not while the new window draws.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
         If Settings IsNot Nothing Then
             ' Files of the former formats, which the start converts with a message each.
             For Each Old In {"RLC.ini", "RLC_image.ini", "RLC_setthing.xml", "RLC_image.xml", "RLC_trackname.xml"}

@@ -191,8 +191,13 @@ Public Class RaceTests
         Next
         File.WriteAllText(App & "RLC_ini.xml", "<RLC_setup version=""1.0"" />")
         Dim Run = Process.Start(New ProcessStartInfo("mono", "WindowsApplication1.exe /CSV /HT4 """ & App & "gtr2_race.txt""") With {.WorkingDirectory = App, .UseShellExecute = False})
-        Dim Found = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name ""RLC Quick Mode""") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        Assert.True(Found.WaitForExit(60000))
+        ' xdotool ends with an X error when a window closes while it searches; it then searches again.
+        Dim Found As Process
+        Dim Until As Date = Now.AddSeconds(60)
+        Do
+            Found = Process.Start(New ProcessStartInfo("xdotool", "search --sync --name ""RLC Quick Mode""") With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+            Assert.True(Found.WaitForExit(60000))
+        Loop Until Found.ExitCode = 0 Or Now > Until
         Process.Start("xdotool", "key Return").WaitForExit()
         Assert.True(Run.WaitForExit(30000))
         Dim Page = File.ReadAllText(App & "gtr2_race.html")
