@@ -71,6 +71,8 @@ Friend Module Program
         Dim Left As New Queue(Of Object)(Answers)
         Dim T As New Timer With {.Interval = 100}
         Dim Posted As Boolean
+        Dim Answered As Form = Nothing
+        Dim AnsweredAt As Date
         AddHandler T.Tick,
             Sub()
                 If Posted Then Exit Sub
@@ -78,7 +80,7 @@ Friend Module Program
                 For Each Open As Form In Application.OpenForms
                     If Open.Modal And Open.Visible Then Dialog = Open
                 Next
-                If Dialog Is Nothing Then Exit Sub
+                If Dialog Is Nothing OrElse (Dialog Is Answered And Now < AnsweredAt.AddSeconds(3)) Then Exit Sub
                 T.Stop()
                 Dim Kind As String = Dialog.GetType.Name
                 If Kind = "MessageBoxForm" Then
@@ -88,6 +90,11 @@ Friend Module Program
                 ' Answered once this tick is over, so that a dialog the answer opens is answered too.
                 T.Start()
                 Posted = True
+                ' A dialog that is still closing is not answered twice; shown again, or still open after
+                ' a while, it is.
+                Answered = Dialog
+                AnsweredAt = Now
+                AddHandler Dialog.VisibleChanged, Sub() Answered = Nothing
                 Dialog.BeginInvoke(New MethodInvoker(
                     Sub()
                         Posted = False
