@@ -70,34 +70,28 @@ Friend Module Program
         Dim Said As New List(Of String)
         Dim Left As New Queue(Of Object)(Answers)
         Dim T As New Timer With {.Interval = 100}
-        Dim Posted As Boolean
         Dim Answered As Form = Nothing
         Dim AnsweredAt As Date
         AddHandler T.Tick,
             Sub()
-                If Posted Then Exit Sub
                 Dim Dialog As Form = Nothing
                 For Each Open As Form In Application.OpenForms
                     If Open.Modal And Open.Visible Then Dialog = Open
                 Next
                 If Dialog Is Nothing OrElse (Dialog Is Answered And Now < AnsweredAt.AddSeconds(3)) Then Exit Sub
-                T.Stop()
                 Dim Kind As String = Dialog.GetType.Name
                 If Kind = "MessageBoxForm" Then
                     Said.Add(CStr(Dialog.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)))
                 End If
                 Dim A As Object = If(Left.Count > 0, Left.Dequeue, Nothing)
-                ' Answered once this tick is over, so that a dialog the answer opens is answered too.
-                T.Start()
-                Posted = True
                 ' A dialog that is still closing is not answered twice; shown again, or still open after
-                ' a while, it is.
+                ' a while, it is. It is answered once this tick is over, so that a dialog the answer
+                ' opens is answered too.
                 Answered = Dialog
                 AnsweredAt = Now
                 AddHandler Dialog.VisibleChanged, Sub() Answered = Nothing
                 Dialog.BeginInvoke(New MethodInvoker(
                     Sub()
-                        Posted = False
                         If A Is Nothing Then
                             Said.Add("UNEXPECTED " & Dialog.Text)
                             Dialog.Close()
