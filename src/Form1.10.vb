@@ -495,10 +495,10 @@ Partial Public Class Form1
                 NowWrites = NowWrites & "<meta name=""ROBOTS"" content=""NOINDEX,NOFOLLOW"" />" & CR
             End If
             Dim TmpTitle = Se.Title
-            ' Tags are removed for the title element only, while h1 keeps the markup. Every "<"
-            ' must have a ">" after it.
+            ' Tags are removed for the title element only, while h1 keeps the markup. A "<"
+            ' without a ">" after it is written as &lt;.
             While TmpTitle.Contains("<")
-                TmpTitle = TmpTitle.Remove(TmpTitle.IndexOf("<"), TmpTitle.IndexOf(">") - TmpTitle.IndexOf("<") + 1)
+                TmpTitle = RegularExpressions.Regex.Replace(TmpTitle, "<[^>]*>", "").Replace("<", "&lt;")
             End While
             NowWrites = NowWrites & String.Format("<title>{0}</title>", TmpTitle) & CR
             NowWrites = NowWrites & String.Format("<link rel=""stylesheet"" type=""text/css"" href=""{0}"" />", Se.Race(1).CSSName) & CR

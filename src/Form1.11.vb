@@ -62,10 +62,11 @@ Partial Public Class Form1
 
             Dim title As String
             title = Se.Title
-            ' A title element cannot hold markup, so each <...> run is cut out. Example: "Cup
-            ' <b>R1</b>" becomes "Cup R1". The h1 below keeps Se.Title unchanged.
+            ' A title element cannot hold markup, so each <...> run is cut out and a "<" left
+            ' without its ">" is written as &lt;. Example: "Cup <b>R1</b> <" becomes "Cup R1 &lt;".
+            ' The h1 below keeps Se.Title unchanged.
             Do While title.Contains("<")
-                title = title.Remove(title.IndexOf("<"), title.IndexOf(">") - title.IndexOf("<") + 1)
+                title = System.Text.RegularExpressions.Regex.Replace(title, "<[^>]*>", "").Replace("<", "&lt;")
             Loop
             FH = FH & "<title>" & title & "</title>" & CR
             FH = FH & String.Format("<link rel=""stylesheet"" type=""text/css"" href=""{0}"" />", Se.Race(1).CSSName) & CR
@@ -120,15 +121,15 @@ Partial Public Class Form1
 
             colg = colg & "  <thead>" & CR
             colg = colg & "    <tr class=""t_head"">" & CR
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 1, 's', 3)", "ID")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 2, 's', 3)", "Date")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 3, 's', 3)", "Start")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 4, 's', 3)", "Track")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 5, 's', 3)", "Time")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 6, 'n', 1)", "Laps")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 7, 'n', 1)", "Entry")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 8, 's', 3)", "Winner")
-            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 9, 's', 3)", "Car")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 0, 's', 3)", "ID")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 1, 's', 3)", "Date")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 2, 's', 3)", "Start")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 3, 's', 3)", "Track")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 4, 's', 3)", "Time")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 5, 'n', 1)", "Laps")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 6, 'n', 1)", "Entry")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 7, 's', 3)", "Winner")
+            colg = colg & String.Format(Thf, "ST('EVENT_LIST', 8, 's', 3)", "Car")
             colg = colg & "    </tr>" & CR
             colg = colg & "  </thead>" & CR
             colg = colg & "  <tbody>" & CR
@@ -555,6 +556,7 @@ jump:
         End If
 
         Dim b As New SolidBrush(Color.Red)
+        Dim FF As New Font("Arial", 13, GraphicsUnit.Pixel)
         Dim i As Integer
         For i = 0 To 5
             b.Color = System.Drawing.Color.FromArgb(GColor(i, 0) + &HFF000000)
@@ -562,9 +564,10 @@ jump:
             ' inside it.
             g.FillRectangle(b, 216, 20 + 27 * i, 65, 23)
             b.Color = System.Drawing.Color.FromArgb(GColor(i, 1) + &HFF000000)
-            g.DrawString("DDS250", New Font("Arial", 13, GraphicsUnit.Pixel), b, 222, 24 + 27 * i)
+            g.DrawString("DDS250", FF, b, 222, 24 + 27 * i)
         Next
 
+        FF.Dispose()
         b.Dispose()
         g.Dispose()
     End Sub

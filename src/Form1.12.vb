@@ -341,14 +341,14 @@ Partial Public Class Form1
                     While Not (Words(1) = Eve.Pl(r).Name Or r >= Eve.Entry)
                         r += 1
                     End While
-                    If r <= Eve.Entry Then
+                    If Words(1) = Eve.Pl(r).Name Then
 
                         ' The driver's block is read up to the next blank line. BestLap is taken
                         ' only after a Vehicle line matching the driver's CarFullName in the same
                         ' block.
                         While Not (line = "" Or line = Nothing)
                             line = reader.ReadLine
-                            If line.Contains("=") Then
+                            If line IsNot Nothing AndAlso line.Contains("=") Then
                                 Words2 = line.Split(Chars, 2)
                             Else
                                 Words2(0) = Nothing
@@ -676,7 +676,6 @@ Partial Public Class Form1
         SeriesTitle_box.Text = Se.Title
         Path_box.Text = Se.OutFolder
         HTML_box.Text = Se.OutFileName
-        Form6.RetireWork.Checked = Se.PointforRetire
         For Each C As Control In New Control() {Label32, Label33, Label34, SeriesTitle_box, Path_box, HTML_box, Browse_folder, GroupBox3, Button3, FolderAdd}
             C.Enabled = True
         Next

@@ -240,9 +240,9 @@ Partial Public Class Form1
                         oneline = sr.ReadLine
                         TCPFT_Ex = False
 
-                        ' The section ends only at the next line starting with "[", so the file
-                        ' must end with an "[END]" line.
-                        Do Until oneline.StartsWith("[")
+                        ' The section ends at the next line starting with "[" or at the end of
+                        ' the file.
+                        Do Until oneline Is Nothing OrElse oneline.StartsWith("[")
 
                             formated_name = ""
                             Path = ""
@@ -302,10 +302,11 @@ Partial Public Class Form1
 
                             oneline = sr.ReadLine
                         Loop
-                        ' This closes the open CarType, or the game element if the section held no
-                        ' car lines. The next section or "[END]" then closes the game element with
-                        ' the full end tag.
-                        xmlWtr.WriteEndElement()
+                        ' This closes the open CarType, if the section held car lines. The next
+                        ' section or "[END]" then closes the game element with the full end tag.
+                        If TCPFT_Ex = True Then
+                            xmlWtr.WriteEndElement()
+                        End If
                     Else
                         If oneline = "[END]" Then
                             xmlWtr.WriteFullEndElement()

@@ -47,8 +47,8 @@ Partial Public Class Form1
                         r_gn = sr.ReadLine
                         ' Reading stops at the next line starting with "[", and that line stays in
                         ' r_gn so the outer loop checks it as a section header without reading
-                        ' another line.
-                        Do Until r_gn.StartsWith("[")
+                        ' another line, or at the end of the file.
+                        Do Until r_gn Is Nothing OrElse r_gn.StartsWith("[")
                             r_tn = ""
                             r_pt = ""
                             ' A track line splits at its first comma. The left part is the path

@@ -160,7 +160,7 @@ Partial Public Class Form1
                     '選手インデクス初期化
                     Do
                         LogSt = reader.ReadLine()
-                        If LogSt.Contains("=") Then
+                        If LogSt IsNot Nothing AndAlso LogSt.Contains("=") Then
                             stlist_sub = LogSt.Split("=".ToCharArray(), 2)
                         Else
                             stlist_sub(0) = Nothing
@@ -263,7 +263,7 @@ Partial Public Class Form1
                                             ' converts it to a number. For example, "0" gives
                                             ' index 1.
                                             d = CInt(stlist(0) + 1)
-                                            .TimeTable(d) = stlist(1)
+                                            .TimeTable(d) = Val(stlist(1))
                                             .LapTime(d) = module1.ChangeTime2Sec(stlist(2))
                                             .Shortcut(d) = False
 
@@ -346,6 +346,7 @@ Partial Public Class Form1
                                 Eve.Entry -= 1
                             Else
                                 Eve.Pl(j) = Eve.Pl(Eve.Entry)
+                                Eve.Pl(j).ID = j
                                 Eve.Pl.RemoveAt(Eve.Entry)
                                 Eve.Entry -= 1
                             End If

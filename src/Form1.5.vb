@@ -200,9 +200,11 @@ Partial Public Class Form1
                                         .PMass = CInt(CDbl(xr.Value) - 0)
                                     Case "Lap"
                                         xr.MoveToAttribute("num")
-                                        ' The lap number is used directly as the array index, so
-                                        ' it must lie within 0..300.
+                                        ' The lap number is used directly as the array index. The
+                                        ' arrays grow past 300 laps, keeping one index after the lap
+                                        ' for the finish time.
                                         Lapcnt = xr.Value
+                                        If Lapcnt >= UBound(TimeT) Then ReDim Preserve TimeT(Lapcnt + 1), LaptimeT(Lapcnt + 1), SCT(Lapcnt + 1), SCA(Lapcnt + 1), PitT(Lapcnt + 1), S1(Lapcnt + 1), S2(Lapcnt + 1), S3(Lapcnt + 1)
                                         xr.MoveToAttribute("et")
                                         TimeT(Lapcnt) = CDbl(xr.Value) - 0
                                         ' Only the presence of the pit attribute counts, not its

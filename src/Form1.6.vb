@@ -131,14 +131,13 @@ Partial Public Class Form1
                     '一致するIDを検索する
                     Loop1 = 1
                     ' The search stops at Entry, so a name matching no entry lands on the last
-                    ' one. A time is then stored only if the block's Vehicle line equals that
-                    ' entry's car.
+                    ' one; its block is then passed over.
                     Do Until New_SS(1) = Eve.Pl(Loop1).Name Or Loop1 >= Eve.Entry
                         Loop1 = Loop1 + 1
                     Loop
                     'ループで回ったかどうか
 
-                    If Loop1 <= Eve.Entry Then
+                    If New_SS(1) = Eve.Pl(Loop1).Name Then
 
                         ' Reads the rest of this driver's block, up to a blank line.
                         Do Until L = "" Or L = Nothing
@@ -212,8 +211,8 @@ Partial Public Class Form1
         Dim Driver As String
         Dim editflag As Boolean
 
-        ' The corrected log is written beside the source, with "_fix" inserted before ".txt".
-        Dim editname As String = Filebasename.Replace(".txt", "_fix.txt")
+        ' The corrected log is written beside the source, its extension replaced by "_fix.txt".
+        Dim editname As String = IO.Path.ChangeExtension(Filebasename, Nothing) & "_fix.txt"
 
         Using SR As New StreamReader(Filebasename)   '元ファイルの場所
 
@@ -244,13 +243,14 @@ Partial Public Class Form1
                                 Driver = b3
                                 N1 = 0
 
-                                ' The search starts at index 0, which Pl also holds.
-                                Do Until b3 = Eve.Pl(N1).Name Or N1 > Eve.Entry
+                                ' The search starts at index 0, which Pl also holds. A name
+                                ' matching no entry leaves N1 past Entry, and no QualTime is written.
+                                Do Until N1 > Eve.Entry OrElse b3 = Eve.Pl(N1).Name
                                     N1 = N1 + 1
                                 Loop
 
                             Case "Laps"
-                                If Eve.Pl(N1).QualTime < 2000000000 Then
+                                If N1 <= Eve.Entry AndAlso Eve.Pl(N1).QualTime < 2000000000 Then
 
                                     ' This is written before the Laps line itself, so the new
                                     ' QualTime lands just above Laps.

@@ -269,6 +269,7 @@ Partial Public Class Form1
             If isGrid = True Then
                 Cont += "      <td>Weight</td>" & CR
             End If
+            Cont += "    </tr>" & CR
         End If
         Cont += "  </thead>" & CR
         Cont += "  <tbody>" & CR

@@ -539,8 +539,8 @@ Partial Public Class Form1
             s = s & "  </thead>" + CR
 
             s = s + "  <tbody>" & CR
-            ' Starts at 1 and has no early exit. With the step below, the second table has at most
-            ' Eve.Lap rows while the first has Eve.Lap + 1.
+            ' Starts at 1 and has no early exit. With the step below, the second table runs one row
+            ' past its longest Run, so a full-distance driver gets row Eve.Lap + 1 as in the first.
             loop_to_end = 1
             For i = divider To Eve.Entry
                 If Eve.Pl(i).Run > loop_to_end Then
@@ -548,7 +548,7 @@ Partial Public Class Form1
                 End If
             Next i
 
-            If loop_to_end < Eve.Lap Then loop_to_end += 1
+            If loop_to_end <= Eve.Lap Then loop_to_end += 1
 
             For ii = 1 To loop_to_end
                 s = s & String.Format("    <tr class=""{0}"">", oe(ii)) & CR

@@ -20,13 +20,12 @@ Public Class Form4
         'ルートノードのエレメントにナビゲート
         navigator.MoveToChild("RLC_trackname", "")
         'ルートノードの子供にナビゲート
-        navigator.MoveToFirstChild()
+        Dim HasGame As Boolean = navigator.MoveToChild("game", "")
 
         ' After the loop, 1 means the navigator is on the matching game element. 2 means no game
-        ' matched and it is back on the root element. 3 means the current child is not a game
-        ' element, or the root has no children; then nothing is added, but the file is still
-        ' rewritten.
-        rtnflg = 0
+        ' matched, or the root holds none, and it is on the root element. Only game elements are
+        ' visited, so 3 (a child that is not a game element) does not occur.
+        rtnflg = If(HasGame, 0, 2)
         'RLC_trackname の子ノード
         Do While rtnflg = 0
             ' ノードの名前とタイプ
@@ -44,7 +43,7 @@ Public Class Form4
                 Else
                     ' 次のgameノード 親ノードに戻す
                     navigator.MoveToParent()
-                    If navigator.MoveToNext(XPathNodeType.Element) = False Then
+                    If navigator.MoveToNext("game", "") = False Then
                         ' 最後のgameノード
                         navigator.MoveToParent()
                         rtnflg = 2

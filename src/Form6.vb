@@ -51,9 +51,10 @@ Public Class Form6
         Poin16.Text = Form1.Se.Point(16)
         PoinF.Text = Form1.Se.Point(17)
         PoinP.Text = Form1.Se.Point(0)
+        RetireWork.Checked = Form1.Se.PointforRetire
 
-        ' Must stay after the text assignments: each one raises TextChanged, which re-enables the
-        ' apply button.
+        ' Must stay after the assignments above: each one raises TextChanged or CheckedChanged,
+        ' which re-enables the apply button.
         Button1.Enabled = False
     End Sub
 
@@ -78,6 +79,7 @@ Public Class Form6
         Form1.Se.Point(16) = Val(Poin16.Text)
         Form1.Se.Point(17) = Val(PoinF.Text)
         Form1.Se.Point(0) = Val(PoinP.Text)
+        Form1.Se.PointforRetire = RetireWork.Checked
         ' Reloads the stored values and disables apply again.
         refe()
         ' Red marks the settings as changed but not yet saved.
@@ -94,14 +96,8 @@ Poin14.TextChanged, Poin13.TextChanged, Poin12.TextChanged, Poin11.TextChanged, 
     End Sub
 
     Private Sub RetireWork_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RetireWork.CheckedChanged
-        ' The retirement rule is written to the settings at once, not on apply, and refe does not
-        ' restore it on discard.
+        ' The retirement rule is written to the settings on apply, and refe restores it on discard.
         Button1.Enabled = True
-        If RetireWork.Checked = True Then
-            Form1.Se.PointforRetire = True
-        Else
-            Form1.Se.PointforRetire = False
-        End If
 
     End Sub
 End Class

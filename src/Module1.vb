@@ -88,6 +88,7 @@ Module module1
   Friend Function Name_change(ByVal SS As String)
     Dim FF = New Font("Arial", 14, GraphicsUnit.Pixel)
     Dim MW = TextRenderer.MeasureText(SS, FF).Width
+    FF.Dispose()
 
     If MW > 69 Then
       If SS.Contains("-") = True Then
@@ -117,9 +118,9 @@ Module module1
       Case 1
         rV = Val(Time_st)
       Case 2
-        rV = Mtch1(0) * 60 + Mtch1(1)
+        rV = Val(Mtch1(0)) * 60 + Val(Mtch1(1))
       Case 3
-        rV = Mtch1(0) * 3600 + Mtch1(1) * 60 + Mtch1(2)
+        rV = Val(Mtch1(0)) * 3600 + Val(Mtch1(1)) * 60 + Val(Mtch1(2))
       Case Else
         rV = 0
     End Select

@@ -46,6 +46,17 @@ Friend Module Program
         Return Dir
     End Function
 
+    ''' <summary>
+    ''' The RACE 07 qualifying log with Zed, who is not in the race, after the last entry and in
+    ''' her car, and Frank's block again at the end of the file with no blank line after it.
+    ''' </summary>
+    Friend Function QualWithAStranger(ByVal D As String) As String
+        File.WriteAllText(D & "stranger_qual.txt", File.ReadAllText(D & "race07_qual.txt") &
+                          "[Slot003]" & vbLf & "Driver=Zed" & vbLf & "Vehicle=Alfa 156" & vbLf & "BestLap=1:29.000" & vbLf & vbLf &
+                          "[Slot004]" & vbLf & "Driver=Frank" & vbLf & "Vehicle=Seat Leon" & vbLf & "BestLap=1:31.500")
+        Return D & "stranger_qual.txt"
+    End Function
+
     ''' <summary>Opens a log with the Race tab's Browse button, answering its dialogs.</summary>
     Friend Function Browse(ByVal F As Form1, ByVal Log As String, ByVal ParamArray More() As Object) As List(Of String)
         Return Answer(Sub() F.OpenButton.PerformClick(), New Object() {Log}.Concat(More).ToArray)

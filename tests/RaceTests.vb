@@ -61,6 +61,27 @@ Public Class RaceTests
     End Sub
 
     <Fact>
+    Public Sub OldFilesWithAnEmptySectionOrNoEndLineConvert()
+        File.WriteAllText(ProgPath & "RLC_ini.xml", "<RLC_setup version=""1.0"" />")
+        File.Delete(ProgPath & "RLC_image.xml")
+        File.WriteAllLines(ProgPath & "RLC.ini", {"[GTR2_TrackName]", """2003_Monza"",""Monza Circuit"""})
+        File.WriteAllLines(ProgPath & "RLC_image.ini", {"[GTR_Carimage]", "[GTR2_Carimage]", """Lister Storm"",""img/lister.jpg"""})
+        Try
+            Dim Said = Answer(Sub() Start(Nothing), "OK", "OK")
+            Assert.Contains("RLC_image.xml", Said(0))
+            Assert.Contains("RLC_trackname.xml", Said(1))
+            Dim Images = Xml.Linq.XDocument.Load(ProgPath & "RLC_image.xml").Root.Elements("game")
+            Assert.Equal({"GTR", "GTR2"}, Images.Select(Function(G) G.Attribute("name").Value))
+            Assert.Equal("img/lister.jpg", Images(1).Element("CarType").Element("Path").Value)
+            Assert.Equal("Monza Circuit", Xml.Linq.XDocument.Load(ProgPath & "RLC_trackname.xml").Root.Element("game").Element("Track").Attribute("name").Value)
+        Finally
+            For Each Old In {"RLC.ini", "RLC_image.ini", "RLC_image.xml", "RLC_trackname.xml"}
+                File.Delete(ProgPath & Old)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub TextLogGivesPreviewAndOutputName()
         Dim F = Start()
         Dim D = Logs()
@@ -102,6 +123,58 @@ Public Class RaceTests
         Said = Answer(Sub() F.AddQlog.PerformClick(), D & "2026_08_01_19_30_00-99Q.xml", "OK")
         Assert.Equal("たぶん予選データを正常に読み込みました", Said.Single)
         Assert.Equal("Lena", F.PoleBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub TextLogReadToItsLastLineUnderACommaCulture()
+        Dim F = Start()
+        Dim D = Logs()
+        File.WriteAllText(D & "gtr2_race.txt", File.ReadAllText(D & "gtr2_race.txt").TrimEnd())
+        Dim Culture = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Assert.Empty(Browse(F, D & "gtr2_race.txt"))
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = Culture
+        End Try
+        Assert.Equal("Dave", F.Eve.Pl(F.Eve.Entry).Name)
+        Assert.Equal(980000UI, F.Eve.Pl(1).QualTime)
+        Assert.Equal({99D, 100.5D}, {F.Eve.Pl(1).LapTime(2), F.Eve.Pl(1).TimeTable(2)})
+    End Sub
+
+    <Fact>
+    Public Sub XmlLogOfMoreThan300Laps()
+        Dim F = Start()
+        Dim D = Logs()
+        Dim Log = Xml.Linq.XDocument.Load(D & "2026_08_01_20_00_00-99R1.xml")
+        For Each Car In Log.Descendants("Driver").Take(2)
+            Car.Element("Laps").Value = "310"
+            For N = 4 To 310
+                Car.Element("FinishTime").AddBeforeSelf(New Xml.Linq.XElement("Lap", New Xml.Linq.XAttribute("num", N), New Xml.Linq.XAttribute("et", 95 * N - 95), "95.0000"))
+            Next
+            Car.Element("FinishTime").Value = CStr(95 * 310)
+        Next
+        Log.Save(D & "long.xml")
+        Browse(F, D & "long.xml")
+        Assert.Equal("310", F.LapsBox.Text)
+    End Sub
+
+    <Fact>
+    Public Sub QualifyingOfADriverNotInTheRaceIsNotTaken()
+        Dim F = Start()
+        Dim D = Logs()
+        ' 51 slots: the reader keeps 50 entries, so the last slot matches none of them.
+        Dim Race = File.ReadAllText(D & "race07_race.txt")
+        Dim Gina = Race.Substring(Race.IndexOf("[Slot002]"))
+        For N = 1 To 48
+            Race &= Gina.Replace("Driver=Gina", "Driver=Extra" & N)
+        Next
+        File.WriteAllText(D & "race07_race.txt", Race)
+        Browse(F, D & "race07_race.txt")
+        Answer(Sub() F.AddQlog.PerformClick(), QualWithAStranger(D), "OK")
+        Assert.Equal("Gina", F.PoleBox.Text)
+        Assert.Contains(D & "race07_race_fix.txt", Answer(Sub() F.EditLog.PerformClick(), "OK").Single)
+        Assert.Contains("Driver=Extra48", File.ReadAllLines(D & "race07_race_fix.txt"))
     End Sub
 
     <Fact>
