@@ -304,8 +304,9 @@ Partial Public Class Form1
                         Case "[General]"
                             rs = sr.ReadLine
                             ' The loop stops at the next "[" line and leaves it in rs, so the
-                            ' outer Select Case handles that header without another read.
-                            Do Until rs.StartsWith("[")
+                            ' outer Select Case handles that header without another read, or at
+                            ' the end of the file.
+                            Do Until rs Is Nothing OrElse rs.StartsWith("[")
                                 ' A key is the text before the first "=" and the value is
                                 ' everything after it. A line with no "=" gets Nothing as its key
                                 ' and matches no case.

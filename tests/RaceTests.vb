@@ -74,6 +74,11 @@ Public Class RaceTests
             Assert.Equal({"GTR", "GTR2"}, Images.Select(Function(G) G.Attribute("name").Value))
             Assert.Equal("img/lister.jpg", Images(1).Element("CarType").Element("Path").Value)
             Assert.Equal("Monza Circuit", Xml.Linq.XDocument.Load(ProgPath & "RLC_trackname.xml").Root.Element("game").Element("Track").Attribute("name").Value)
+            File.Delete(ProgPath & "RLC_ini.xml")
+            File.WriteAllLines(ProgPath & "RLC.ini", {"[General]", "FileFormat=""%GAME_%LOGFILE"""})
+            Dim F As Form1 = Nothing
+            Assert.Empty(Answer(Sub() F = Start(Nothing)))
+            Assert.Equal("%GAME_%LOGFILE", F.OutFormat.Text)
         Finally
             For Each Old In {"RLC.ini", "RLC_image.ini", "RLC_image.xml", "RLC_trackname.xml"}
                 File.Delete(ProgPath & Old)
