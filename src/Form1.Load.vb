@@ -77,7 +77,7 @@ Partial Public Class Form1
 
         '車種画像ファイルコンバート
         If File.Exists(AppConf.ProgPath & "RLC_image.ini") And Not File.Exists(AppConf.ProgPath & "RLC_image.xml") Then
-            xmlconv_0()
+            xmlconv_CarImage()
             File.Delete(AppConf.ProgPath & "RLC_image.ini")
             mlogname = "古い書式の車種画像設定ファイルが発見されたので、新書式にコンバート、古いものを削除しました。" & CR
             mlogname += "新しい車種画像設定ファイルは" & CR
@@ -88,7 +88,7 @@ Partial Public Class Form1
 
         'コンフィグファイルコンバート
         If File.Exists(AppConf.ProgPath & "RLC.ini") Then
-            xmlconv_1()
+            xmlconv_TrackName()
 
         End If
 
@@ -183,7 +183,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub xmlconv_0()
+    Private Sub xmlconv_CarImage()
         Dim car_counter As Integer
         Dim path_counter As Integer
         Dim mlogname As String
@@ -200,7 +200,7 @@ Partial Public Class Form1
         Dim name_old As String
 
 
-        'Xlsettingsオブジェクトの作成と設定：protectedコンストラクタなので、Create()メソッドを使用する
+        'XmlWriterSettingsオブジェクトの作成と設定：protectedコンストラクタなので、Create()メソッドを使用する
         Dim xwSettings As New XmlWriterSettings()
         'デフォルトでは、false
         xwSettings.Indent = True
@@ -208,11 +208,11 @@ Partial Public Class Form1
         '指定できる文字列は、"\t", "\n", "\r"のみ
         xwSettings.IndentChars = ("  ")
 
-        Dim TCPFT_Ex As Boolean
+        Dim CarTypeOpen As Boolean
         Dim ExFlag As Boolean
 
 
-        'Xlswriterオブジェクトの作成
+        'XmlWriterオブジェクトの作成
         Using xmlWtr As XmlWriter = XmlWriter.Create(NLogName, xwSettings)
 
             xmlWtr.WriteStartElement("RLC_Carimage")
@@ -238,7 +238,7 @@ Partial Public Class Form1
 
                         name_old = ""
                         oneline = sr.ReadLine
-                        TCPFT_Ex = False
+                        CarTypeOpen = False
 
                         ' The section ends at the next line starting with "[" or at the end of
                         ' the file.
@@ -272,12 +272,12 @@ Partial Public Class Form1
                             ' line's, so adjacent lines for one car share an element. A name
                             ' repeated later in the section opens a second one.
                             If name_old <> formated_name And formated_name <> "" Then
-                                If TCPFT_Ex = True Then
+                                If CarTypeOpen = True Then
                                     xmlWtr.WriteEndElement()
                                 End If
                                 xmlWtr.WriteStartElement("CarType")
                                 xmlWtr.WriteAttributeString("name", formated_name)
-                                TCPFT_Ex = True
+                                CarTypeOpen = True
 
                                 name_old = formated_name
 
@@ -304,7 +304,7 @@ Partial Public Class Form1
                         Loop
                         ' This closes the open CarType, if the section held car lines. The next
                         ' section or "[END]" then closes the game element with the full end tag.
-                        If TCPFT_Ex = True Then
+                        If CarTypeOpen = True Then
                             xmlWtr.WriteEndElement()
                         End If
                     Else

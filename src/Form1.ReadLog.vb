@@ -64,7 +64,7 @@ Partial Public Class Form1
                         End If
 
                     Case "Scene"
-                        Dim trackname_bad As Boolean = False
+                        Dim trackname_found As Boolean = False
                         gFlag += 1
                         Eve.CourseFile = stlist_sub(1)
                         linef = getTrackName(Eve.Title, Eve.CourseDiscName)
@@ -83,9 +83,9 @@ Partial Public Class Form1
                                                     Eve.CourseFullName = linef
                                                     ' This is set True only when a name was read from
                                                     ' the .gdb file. That sends the name to
-                                                    ' Add_TrackrRcord instead of opening the Form4
+                                                    ' Add_TrackRecord instead of opening the Form4
                                                     ' dialog.
-                                                    trackname_bad = True
+                                                    trackname_found = True
                                                 End If
                                             End If
                                         End If
@@ -96,7 +96,7 @@ Partial Public Class Form1
                                                 linef = get_trackname(trackname1)
                                                 If linef <> "" Then
                                                     Eve.CourseFullName = linef
-                                                    trackname_bad = True
+                                                    trackname_found = True
                                                 End If
                                             End If
                                         End If
@@ -107,12 +107,12 @@ Partial Public Class Form1
                                                 linef = get_trackname(trackname1)
                                                 If linef <> "" Then
                                                     Eve.CourseFullName = linef
-                                                    trackname_bad = True
+                                                    trackname_found = True
                                                 End If
                                             End If
                                         End If
                                 End Select
-                                If trackname_bad = False Then
+                                If trackname_found = False Then
                                     Form4.CodeName.Text = Eve.CourseDiscName
                                     Form4.TrackName.Text = Eve.CourseDiscName
                                     Dim dialogPos As Point = Me.Location
@@ -121,7 +121,7 @@ Partial Public Class Form1
                                     Form4.Location = dialogPos
                                     Form4.ShowDialog()
                                 Else
-                                    Form4.Add_TrackrRcord(Eve.Title, Eve.CourseDiscName, Eve.CourseFullName)
+                                    Form4.Add_TrackRecord(Eve.Title, Eve.CourseDiscName, Eve.CourseFullName)
                                 End If
                             Else
                                 Eve.CourseFullName = Eve.CourseDiscName

@@ -450,7 +450,7 @@ Partial Public Class Form1
 
         Dim sheet As New StringBuilder(2048)
         Dim temp As String
-        Dim InSmalllerSpan As Integer
+        Dim InSmallerSpan As Integer
         Dim HeatFlag As Boolean
         Dim NowHeat As Integer
 
@@ -542,7 +542,7 @@ Partial Public Class Form1
 
             temp = ""
 
-            InSmalllerSpan = 1
+            InSmallerSpan = 1
 
             '出力コース名設定
             BufRace = New RaceEvent
@@ -558,19 +558,19 @@ Partial Public Class Form1
 
                 'レース名作成
                 If Se.Race(i).CourseDiscName = Se.Race(i + 1).CourseDiscName And i < Se.Round Then
-                    InSmalllerSpan += 1
+                    InSmallerSpan += 1
                 Else
-                    If InSmalllerSpan = 1 Then
+                    If InSmallerSpan = 1 Then
                         temp = temp & ">"
                     Else
-                        temp = temp & String.Format(" colspan=""{0}"">", InSmalllerSpan)
+                        temp = temp & String.Format(" colspan=""{0}"">", InSmallerSpan)
                     End If
 
                     NowPoint = Se.Race(i).CourseDiscName
                     NowPoint = NowPoint.Replace("ANDERSTORP", "Anderstorp")
                     temp = temp & NowPoint & "</td>"
                     sw.WriteLine(temp)
-                    InSmalllerSpan = 1
+                    InSmallerSpan = 1
                 End If
 
             Next

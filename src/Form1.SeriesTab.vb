@@ -14,7 +14,7 @@ Partial Public Class Form1
         GColor(5, 0) = &H5353CA : GColor(5, 1) = &HEEEEEE
     End Sub
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GamePath_set_button.Click
+    Private Sub GamePath_set_button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GamePath_set_button.Click
         Dim MLo As Point
         MLo = Me.Location
         MLo.X += 40
@@ -311,7 +311,7 @@ Partial Public Class Form1
 
     Private Sub AddRead_Qual_txt(ByVal FileName As String)
 
-        Dim aaa As Boolean
+        Dim VehicleMatch As Boolean
         Dim VehicleFound As Boolean
         Dim r As Integer
 
@@ -355,9 +355,9 @@ Partial Public Class Form1
                             End If
 
                             If Words2(0) = "Vehicle" And Words2(1) = Eve.Pl(r).CarFullName Then
-                                aaa = True
+                                VehicleMatch = True
                             End If
-                            If Words2(0) = "BestLap" And aaa = True Then
+                            If Words2(0) = "BestLap" And VehicleMatch = True Then
                                 ' The time is scaled as in the xml reader: seconds × 10000.
                                 Eve.Pl(r).QualTime = ChangeTime2Sec(Words2(1)) * 10000
                                 VehicleFound = True
@@ -365,7 +365,7 @@ Partial Public Class Form1
                         End While
                         ' The vehicle match is reset so it cannot carry into the next driver's
                         ' block.
-                        aaa = False
+                        VehicleMatch = False
                     End If
 
 
@@ -434,9 +434,9 @@ Partial Public Class Form1
     ''' </summary>
     Friend Function RepSearch(ByVal E As RaceEvent) As String
         Dim ReplayFile As String = ""
-        Dim ClosestREplayFullName As String = ""
-        Dim ClosestREplayName As String
-        Dim REplayDirInfo As DirectoryInfo
+        Dim ClosestReplayFullName As String = ""
+        Dim ClosestReplayName As String
+        Dim ReplayDirInfo As DirectoryInfo
         Dim ReplaysInFolder() As FileInfo
         Dim LatestRaceTime As DateTime
 
@@ -459,9 +459,9 @@ Partial Public Class Form1
                         LatestRaceTime = E.StartDate.AddSeconds(Convert.ToDouble(Driver.RaceTime))
                     End If
                 Next
-                REplayDirInfo = New DirectoryInfo(AppConf.ReplayFolder)
+                ReplayDirInfo = New DirectoryInfo(AppConf.ReplayFolder)
                 ' Subfolders are searched too. GetFiles throws when ReplayFolder does not exist.
-                ReplaysInFolder = REplayDirInfo.GetFiles("*.vcr", SearchOption.AllDirectories)
+                ReplaysInFolder = ReplayDirInfo.GetFiles("*.vcr", SearchOption.AllDirectories)
                 If ReplaysInFolder.Length = 0 Then Return ""
                 For Each ReplayFileInfo In ReplaysInFolder
                     ReplayDifMin = ReplayFileInfo.LastWriteTime.Subtract(LatestRaceTime).TotalMinutes
@@ -474,31 +474,31 @@ Partial Public Class Form1
                 Next
                 Select Case ReplayFilesInTime.Count
                     Case 0 : Return ""
-                    Case 1 : ClosestREplayFullName = ReplayFilesInTime(0).FullName
+                    Case 1 : ClosestReplayFullName = ReplayFilesInTime(0).FullName
                     ' 20 is above every candidate's difference (all under 10), so the first
                     ' candidate always replaces it and the earliest-written one wins.
                     Case Is > 1 : ReplayDifMin = 20
                         For Each ReplayFileInfo In ReplayFilesInTime
                             ReplayDiffMinutes = ReplayFileInfo.LastWriteTime.Subtract(LatestRaceTime).TotalMinutes
                             If ReplayDiffMinutes < ReplayDifMin Then
-                                ClosestREplayFullName = ReplayFileInfo.FullName
+                                ClosestReplayFullName = ReplayFileInfo.FullName
                                 ReplayDifMin = ReplayDiffMinutes
                             End If
                         Next
                 End Select
 
-                ClosestReplayfileInfo = New FileInfo(ClosestREplayFullName)
-                ClosestREplayName = Path.ChangeExtension(E.OutName, ".vcr")
-                ReplayFile = ClosestREplayName
+                ClosestReplayfileInfo = New FileInfo(ClosestReplayFullName)
+                ClosestReplayName = Path.ChangeExtension(E.OutName, ".vcr")
+                ReplayFile = ClosestReplayName
                 ' The copy beside OutName is skipped when a file of the same length is already
                 ' there.
-                If File.Exists(ClosestREplayName) Then
-                    Dim outvcrFileInfo As New FileInfo(ClosestREplayName)
+                If File.Exists(ClosestReplayName) Then
+                    Dim outvcrFileInfo As New FileInfo(ClosestReplayName)
                     If outvcrFileInfo.Length <> ClosestReplayfileInfo.Length Then
-                        File.Copy(ClosestREplayFullName, ClosestREplayName, True)
+                        File.Copy(ClosestReplayFullName, ClosestReplayName, True)
                     End If
                 Else
-                    File.Copy(ClosestREplayFullName, ClosestREplayName, True)
+                    File.Copy(ClosestReplayFullName, ClosestReplayName, True)
                 End If
 
             Case "GTR2", "GTL", "GT Legends"
@@ -508,8 +508,8 @@ Partial Public Class Form1
                         LatestRaceTime = E.StartDate.AddSeconds(Convert.ToDouble(Driver.RaceTime))
                     End If
                 Next
-                REplayDirInfo = New DirectoryInfo(AppConf.ReplayFolder)
-                ReplaysInFolder = REplayDirInfo.GetFiles("*.vcr", SearchOption.AllDirectories)
+                ReplayDirInfo = New DirectoryInfo(AppConf.ReplayFolder)
+                ReplaysInFolder = ReplayDirInfo.GetFiles("*.vcr", SearchOption.AllDirectories)
                 If ReplaysInFolder.Length = 0 Then Return ""
                 For Each ReplayFileInfo In ReplaysInFolder
                     ReplayDiffMinutes = ReplayFileInfo.LastWriteTime.Subtract(LatestRaceTime).TotalMinutes
@@ -519,27 +519,27 @@ Partial Public Class Form1
                 Next
                 Select Case ReplayFilesInTime.Count
                     Case 0 : Return ""
-                    Case 1 : ClosestREplayFullName = ReplayFilesInTime(0).FullName
+                    Case 1 : ClosestReplayFullName = ReplayFilesInTime(0).FullName
                     Case Is > 1 : ReplayDifMin = 20
                         For Each ReplayFileInfo In ReplayFilesInTime
                             ReplayDiffMinutes = ReplayFileInfo.LastWriteTime.Subtract(LatestRaceTime).TotalMinutes
                             If ReplayDiffMinutes < ReplayDifMin Then
-                                ClosestREplayFullName = ReplayFileInfo.FullName
+                                ClosestReplayFullName = ReplayFileInfo.FullName
                                 ReplayDifMin = ReplayDiffMinutes
                             End If
                         Next
                 End Select
 
-                ClosestReplayfileInfo = New FileInfo(ClosestREplayFullName)
-                ClosestREplayName = Path.ChangeExtension(E.OutName, ".vcr")
-                ReplayFile = ClosestREplayName
-                If File.Exists(ClosestREplayName) Then
-                    Dim outvcrFileInfo As New FileInfo(ClosestREplayName)
+                ClosestReplayfileInfo = New FileInfo(ClosestReplayFullName)
+                ClosestReplayName = Path.ChangeExtension(E.OutName, ".vcr")
+                ReplayFile = ClosestReplayName
+                If File.Exists(ClosestReplayName) Then
+                    Dim outvcrFileInfo As New FileInfo(ClosestReplayName)
                     If outvcrFileInfo.Length <> ClosestReplayfileInfo.Length Then
-                        File.Copy(ClosestREplayFullName, ClosestREplayName, True)
+                        File.Copy(ClosestReplayFullName, ClosestReplayName, True)
                     End If
                 Else
-                    File.Copy(ClosestREplayFullName, ClosestREplayName, True)
+                    File.Copy(ClosestReplayFullName, ClosestReplayName, True)
                 End If
 
             Case "GTR"
@@ -549,16 +549,16 @@ Partial Public Class Form1
         Return ReplayFile
     End Function
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim iiii As DirectoryInfo
-        Dim iiiifinfo As FileInfo
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+        Dim BugDirInfo As DirectoryInfo
+        Dim BugFileInfo As FileInfo
         Dim n As Integer
         Dim fiarray As FileInfo()
         Dim SearchPatt As String
-        iiii = New DirectoryInfo("C:\Desktop")
+        BugDirInfo = New DirectoryInfo("C:\Desktop")
         SearchPatt = "JPN-GTR2-bug_*Race.txt"
 
-        fiarray = iiii.GetFiles(SearchPatt, SearchOption.AllDirectories)
+        fiarray = BugDirInfo.GetFiles(SearchPatt, SearchOption.AllDirectories)
 
         ' Exactly one matching log is required; none or several stop here.
         If fiarray.Length = 0 Then
@@ -568,26 +568,26 @@ Partial Public Class Form1
             MessageBox.Show("該当ファイル複数", "RLC", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         Else
-            iiiifinfo = fiarray(0)
+            BugFileInfo = fiarray(0)
         End If
 
         Clear_Event()
-        LogFileNameBox.Text = iiiifinfo.FullName
+        LogFileNameBox.Text = BugFileInfo.FullName
         ReadLog(False, True, True, False)
         If Eve.Entry = 0 Then Exit Sub
         Dim COPYLOGFILENAME As String
-        If MessageBox.Show(iiiifinfo.FullName + CR + Eve.CourseDiscName + " - " + Eve.StartDate, "RLC", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then Exit Sub
+        If MessageBox.Show(BugFileInfo.FullName + CR + Eve.CourseDiscName + " - " + Eve.StartDate, "RLC", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then Exit Sub
 
         ' The copy goes next to the last round's log, so Se must have at least one round. "Race"
         ' in its name is replaced by the course name, and an existing file of that name stops the
         ' insert.
-        COPYLOGFILENAME = String.Format("{0}{1}{2}", Path.GetDirectoryName(Se.LogName(Se.Round)), PS, iiiifinfo.Name.Replace("Race", Eve.CourseDiscName))
+        COPYLOGFILENAME = String.Format("{0}{1}{2}", Path.GetDirectoryName(Se.LogName(Se.Round)), PS, BugFileInfo.Name.Replace("Race", Eve.CourseDiscName))
 
         If File.Exists(COPYLOGFILENAME) Then
             MessageBox.Show("既に同名ファイルあり", "RLC", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
-        File.Copy(iiiifinfo.FullName, COPYLOGFILENAME, True)
+        File.Copy(BugFileInfo.FullName, COPYLOGFILENAME, True)
 
         n = Val(PreRound.Text)
         ' The log is inserted after the round in PreRound. With PreRound 3 it becomes round 4 and
@@ -602,16 +602,16 @@ Partial Public Class Form1
         PreRound.Text = (n + 1).ToString
 
         SearchPatt = "*.vcr"
-        iiii = New DirectoryInfo(iiiifinfo.DirectoryName)
-        fiarray = iiii.GetFiles(SearchPatt, SearchOption.AllDirectories)
+        BugDirInfo = New DirectoryInfo(BugFileInfo.DirectoryName)
+        fiarray = BugDirInfo.GetFiles(SearchPatt, SearchOption.AllDirectories)
         If fiarray.Length = 1 Then
-            iiiifinfo = fiarray(0)
+            BugFileInfo = fiarray(0)
             ' The replay copy is named from StartDate as yyMMdd and the course name.
             SearchPatt = String.Format("zbug {0:yyMMdd} {1}.vcr", Eve.StartDate, Eve.CourseDiscName)
             ' Form5.TextBox3 is joined directly to "ReplayData", so its text must end with a
             ' separator.
             COPYLOGFILENAME = String.Format("{0}ReplayData{1}{2}", Form5.TextBox3.Text, PS, SearchPatt)
-            File.Copy(iiiifinfo.FullName, COPYLOGFILENAME, True)
+            File.Copy(BugFileInfo.FullName, COPYLOGFILENAME, True)
         Else
 
             MessageBox.Show("リプレイファイルが複数ある", "RLC", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -8,7 +8,7 @@ Partial Public Class Form1
     ''' Builds RLC_trackname.xml from the [..._TrackName] sections of RLC.ini, with one game element
     ''' per section and one Track element per line.
     ''' </summary>
-    Private Sub xmlconv_1()
+    Private Sub xmlconv_TrackName()
         Dim rc As Integer
         Dim InI As String = AppConf.ProgPath & "RLC.ini"
         Dim OutXML As String = AppConf.ProgPath & "RLC_trackname.xml"
@@ -607,7 +607,7 @@ Partial Public Class Form1
         End Using
 
         ' The old file is removed only after the XML settings have been written, so until then
-        ' Readcfg and xmlconv_1 can still read it. The message tells the user the old file was
+        ' Readcfg and xmlconv_TrackName can still read it. The message tells the user the old file was
         ' rebuilt as RLC_ini.xml.
         If File.Exists(AppConf.ProgPath & "RLC.ini") Then
             File.Delete(AppConf.ProgPath & "RLC.ini")

@@ -3,7 +3,7 @@ Imports System.Xml.XPath
 
 Public Class Form4
 
-    Friend Function Add_TrackrRcord(ByVal Game As String, _
+    Friend Function Add_TrackRecord(ByVal Game As String, _
                                      ByVal Track As String, _
                                      ByVal Name As String)
 
@@ -130,7 +130,7 @@ Public Class Form4
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         TrackName.Text = TrackName.Text.Trim(" "c)
         ' The read-only code name is stored as the track path under the current event's title.
-        Add_TrackrRcord(Form1.Eve.Title, CodeName.Text, TrackName.Text)
+        Add_TrackRecord(Form1.Eve.Title, CodeName.Text, TrackName.Text)
         Me.Close()
 
     End Sub
