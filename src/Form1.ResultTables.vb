@@ -113,10 +113,10 @@ Partial Public Class Form1
             b = 0
             ' Entries and laps are numbered from 1. A negative Entry or Run would make the
             ' UInteger conversion throw, and an Entry of 0 skips the scan.
-            For i = 1 To CType(Eve.Entry, UInteger)
+            For i = 1 To Eve.Entry
                 With Eve.Pl(i)
                     If .Run > 0 Then
-                        For j = 1 To CType(.Run, UInteger)
+                        For j = 1 To .Run
                             ' VB "And" does not short-circuit, so Shortcut(j) is read even when
                             ' the time is zero. Shortcut must therefore have an element for every
                             ' lap 1 to Run.
@@ -141,10 +141,10 @@ Partial Public Class Form1
             End If
             ti = 999999999999.0
             b = 0
-            For i = 1 To CType(Eve.Entry, UInteger)
+            For i = 1 To Eve.Entry
                 With Eve.Pl(i)
                     If .Run > 0 Then
-                        For j = 1 To CType(.Run, UInteger)
+                        For j = 1 To .Run
                             If .TimeS2(j) < ti And .TimeS2(j) <> 0 And Not .Shortcut(j) Then
                                 b = i
                                 ti = .TimeS2(j)
@@ -166,10 +166,10 @@ Partial Public Class Form1
             End If
             ti = 999999999999.0
             b = 0
-            For i = 1 To CType(Eve.Entry, UInteger)
+            For i = 1 To Eve.Entry
                 With Eve.Pl(i)
                     If .Run > 0 Then
-                        For j = 1 To CType(.Run, UInteger)
+                        For j = 1 To .Run
                             If .TimeS3(j) < ti And .TimeS3(j) <> 0 And Not .Shortcut(j) Then
                                 b = i
                                 ti = .TimeS3(j)

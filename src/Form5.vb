@@ -14,8 +14,8 @@ Public Class Form5
         '//参照、GTR
         OpenExe.Filter = "GTR.exe|GTR.exe"
         OpenExe.Title = "GTRの実行ファイル(GTR.exe)を指定してください"
-        ' 1 is DialogResult.OK; on cancel the box and the setting stay as they were.
-        If OpenExe.ShowDialog() = 1 Then
+        ' On cancel the box and the setting stay as they were.
+        If OpenExe.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             s1 = System.IO.Path.GetDirectoryName(OpenExe.FileName)
             ' Keeps the stored folder ending in a separator, e.g. C:\Games\GTR becomes
             ' C:\Games\GTR\, while a drive root C:\ already has one.
@@ -29,7 +29,7 @@ Public Class Form5
         '//参照、GTL
         OpenExe.Filter = "GTL.exe|GTL.exe"
         OpenExe.Title = "GT Legendsの実行ファイル(GTL.exe)を指定してください"
-        If OpenExe.ShowDialog() = 1 Then
+        If OpenExe.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             s1 = System.IO.Path.GetDirectoryName(OpenExe.FileName)
             If s1.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then s1 += System.IO.Path.DirectorySeparatorChar
             Me.TextBox2.Text = s1
@@ -41,7 +41,7 @@ Public Class Form5
         '//参照、GTR2
         OpenExe.Filter = "GTR2.exe|GTR2.exe"
         OpenExe.Title = "GTR2の実行ファイル(GTR2.exe)を指定してください"
-        If OpenExe.ShowDialog() = 1 Then
+        If OpenExe.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             s1 = System.IO.Path.GetDirectoryName(OpenExe.FileName)
             If s1.EndsWith(System.IO.Path.DirectorySeparatorChar) = False Then s1 += System.IO.Path.DirectorySeparatorChar
             Me.TextBox3.Text = s1

@@ -6,7 +6,7 @@ Public Class Form8
   ''' Handles Shown, not Activated, so the scan runs once after the form is first drawn. Update
   ''' forces the label to paint before the blocking loop starts.
   ''' </summary>
-  Private Sub Form8_Activated(ByVal sender As Object, _
+  Private Sub Form8_Shown(ByVal sender As Object, _
               ByVal e As System.EventArgs) Handles Me.Shown
     Me.Label1.Text = "フォルダ内のファイルを検証しています"
     Me.Update()
@@ -46,7 +46,7 @@ Public Class Form8
         date_buf.Add(Form1.Eve.StartDate)
         ' ID_buf holds indices into the three parallel lists. Only ID_buf is reordered, so
         ' file_buf1, file_buf2 and date_buf stay aligned.
-        ID_buf.Add(CType(file_buf1.Count - 1, UInt32))
+        ID_buf.Add(file_buf1.Count - 1)
       End If
       Me.Prog.Increment(1)
     Next
@@ -58,7 +58,7 @@ Public Class Form8
         file_buf1.Add(fi2.FullName)
         file_buf2.Add(Form1.Eve.FileNameQual)
         date_buf.Add(Form1.Eve.StartDate)
-        ID_buf.Add(CType(file_buf1.Count - 1, UInt32))
+        ID_buf.Add(file_buf1.Count - 1)
       End If
       Me.Prog.Increment(1)
     Next
@@ -74,7 +74,7 @@ Public Class Form8
       Exit Sub
     End If
 
-    dit_max = CType(file_buf1.Count - 1, UInt32)
+    dit_max = file_buf1.Count - 1
     ' Every pair of slots is compared, with a swap whenever the outer slot's date is earlier than
     ' the inner slot's. After both passes ID_buf lists indices by ascending StartDate, e.g. dates
     ' [3, 1, 2] give [1, 2, 0].
@@ -94,7 +94,7 @@ Public Class Form8
     'このままだと重複する恐れあり
     Me.AddEv = New List(Of String)
     Me.AddEvQ = New List(Of String)
-    For DDit_Lp = 0 To CType(file_buf1.Count - 1, UInt32)
+    For DDit_Lp = 0 To file_buf1.Count - 1
       AddEv.Add(file_buf1(ID_buf(DDit_Lp)))
       AddEvQ.Add(file_buf2(ID_buf(DDit_Lp)))
     Next
@@ -126,7 +126,7 @@ Public Class Form8
         .LogPointRule.Add("")
       End If
 
-      For Lp = 0 To CType(AddEv.Count - 1, UInt32)
+      For Lp = 0 To AddEv.Count - 1
         .LogName.Add(AddEv(Lp))
         .LogNameQual.Add(AddEvQ(Lp))
         .LogPointRule.Add("")

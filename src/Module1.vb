@@ -112,7 +112,7 @@ Module module1
   ''' 3723.5. More than two colons gives 0.
   ''' </summary>
   Friend Function ChangeTime2Sec(ByVal Time_st As String)
-    Dim Mtch1 = Time_st.Split(CType(":", Char))
+    Dim Mtch1 = Time_st.Split(":"c)
     Dim rV As Decimal
     Select Case Mtch1.Length
       Case 1
@@ -273,7 +273,7 @@ Module module1
           Dit_S = Dit_S.Replace("VenueName", "")
           Dit_S = Dit_S.Trim
           If Dit_S.StartsWith("=") Then
-            Dit_S = Dit_S.TrimStart(CType("=", Char))
+            Dit_S = Dit_S.TrimStart("="c)
             Dit_S = Dit_S.Trim
           End If
           Track_Name = Dit_S

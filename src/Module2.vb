@@ -1,24 +1,19 @@
 Module Module2
   Public Function ComparePlID(ByVal x As Person, ByVal y As Person) As Integer
-    Dim retVal As Integer = x.ID.CompareTo(y.ID)
-    Return retVal
+    Return x.ID.CompareTo(y.ID)
   End Function
 
   Public Function ComparePlQualID(ByVal x As Person, ByVal y As Person) As Integer
-    Dim retVal As Integer = x.PosQual.CompareTo(y.PosQual)
-    Return retVal
+    Return x.PosQual.CompareTo(y.PosQual)
   End Function
   Public Function ComparePlGridPosID(ByVal x As Person, ByVal y As Person) As Integer
-    Dim retVal As Integer = x.PosStart.CompareTo(y.PosStart)
-    Return retVal
+    Return x.PosStart.CompareTo(y.PosStart)
   End Function
   Public Function ComparePlFinishID(ByVal x As Person, ByVal y As Person) As Integer
-    Dim retVal As Integer = x.PosFinish.CompareTo(y.PosFinish)
-    Return retVal
+    Return x.PosFinish.CompareTo(y.PosFinish)
   End Function
   Public Function ComparePlBestID(ByVal x As Person, ByVal y As Person) As Integer
-    Dim retVal As Integer = x.PosBestlap.CompareTo(y.PosBestlap)
-    Return retVal
+    Return x.PosBestlap.CompareTo(y.PosBestlap)
   End Function
   Public Function ComparePlQual(ByVal x As Person, ByVal y As Person) As Integer
     Dim retVal As Integer
