@@ -5,10 +5,6 @@ Imports System.Xml
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " Windows フォーム デザイナで生成されたコード "
-
-#End Region
-
 #Region "Read the rFactor file & Preview"
 
 

@@ -1,7 +1,7 @@
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region " RaceSumally "
+#Region " RaceSummary "
     Private Function make_RaceSummary() As String
         ' {0} is the cell text and {1} an optional attribute string. Passing Nothing for {1}
         ' formats as empty, giving a plain <td>.

@@ -4,9 +4,6 @@ Imports System.IO
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "UI部品Phase2"
-#End Region
-
     Private Sub Set_EventRule_Click _
     (ByVal sender As System.Object, ByVal e As System.EventArgs) _
     Handles Set_EventRule.Click
