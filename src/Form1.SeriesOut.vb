@@ -494,9 +494,7 @@ Partial Public Class Form1
             Dim TmpTitle = Se.Title
             ' Tags are removed for the title element only, while h1 keeps the markup. A "<"
             ' without a ">" after it is written as &lt;.
-            While TmpTitle.Contains("<")
-                TmpTitle = RegularExpressions.Regex.Replace(TmpTitle, "<[^>]*>", "").Replace("<", "&lt;")
-            End While
+            TmpTitle = RegularExpressions.Regex.Replace(TmpTitle, "<[^>]*>", "").Replace("<", "&lt;")
             NowWrites = NowWrites & String.Format("<title>{0}</title>", TmpTitle) & CR
             NowWrites = NowWrites & String.Format("<link rel=""stylesheet"" type=""text/css"" href=""{0}"" />", Se.Race(1).CSSName) & CR
 

@@ -65,9 +65,7 @@ Partial Public Class Form1
             ' A title element cannot hold markup, so each <...> run is cut out and a "<" left
             ' without its ">" is written as &lt;. Example: "Cup <b>R1</b> <" becomes "Cup R1 &lt;".
             ' The h1 below keeps Se.Title unchanged.
-            Do While title.Contains("<")
-                title = System.Text.RegularExpressions.Regex.Replace(title, "<[^>]*>", "").Replace("<", "&lt;")
-            Loop
+            title = System.Text.RegularExpressions.Regex.Replace(title, "<[^>]*>", "").Replace("<", "&lt;")
             FH = FH & "<title>" & title & "</title>" & CR
             FH = FH & String.Format("<link rel=""stylesheet"" type=""text/css"" href=""{0}"" />", Se.Race(1).CSSName) & CR
             FH = FH & String.Format("<script type=""text/javascript"" src=""tablesort.js""></script>") & CR
