@@ -416,6 +416,7 @@ Partial Public Class Form1
         Next
 
         Sector_Best_calc()
+        Eve.Pl.Sort(AddressOf ComparePlID)
 
         '自動集計時は再度集計するとき以外に集計結果の展開をしない
         If Not Eve.Title = "" Then
